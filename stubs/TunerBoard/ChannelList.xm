@@ -1,0 +1,5 @@
+001 001 "Preview"
+020 020 "Hits 1"
+032 132 "The Pulse"
+047 047 "Nashville!"
+202 202 "Fox News"
