@@ -1,0 +1,222 @@
+Option Strict On
+Option Explicit On
+
+Imports System.Collections.Generic
+Imports System.IO
+Imports System.Text
+Imports TunerBoard
+
+''' <summary>
+''' Runs the program's own clsTunerBoard against the tuner board stand-in (stubs/TunerBoard),
+''' started in-process on a free loopback port that NORLANOR_COM1 points at. Needs DISPLAY (the
+''' waits pump messages) and MONO_IOMAP=all (the channel list paths use backslashes).
+''' </summary>
+<Collection("Serial line")>
+Public Class TunerBoardTests
+    Implements IDisposable
+
+    Private ReadOnly m_strTemp As String = Path.Combine(Path.GetTempPath(), "tbt-" & Guid.NewGuid().ToString("N"))
+    Private m_objBoard As BoardServer
+
+    Public Sub New()
+        Directory.CreateDirectory(Path.Combine(m_strTemp, "Config"))
+        For n As Integer = 1 To 8
+            Environment.SetEnvironmentVariable("NORLANOR_COM" & n, Nothing)
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If m_objBoard IsNot Nothing Then m_objBoard.Stop()
+        Environment.SetEnvironmentVariable("NORLANOR_COM1", Nothing)
+        Try
+            Directory.Delete(m_strTemp, True)
+        Catch ex As IOException
+        End Try
+    End Sub
+
+    ' Starts the stand-in with these options (plus a free port and a fresh state folder).
+    Private Sub StartBoard(ParamArray args() As String)
+        Dim lstArgs As New List(Of String)(args)
+        lstArgs.AddRange({"--port", "0", "--state", Path.Combine(m_strTemp, "state")})
+        m_objBoard = New BoardServer(BoardOptions.Parse(lstArgs.ToArray()))
+        m_objBoard.Start()
+        Environment.SetEnvironmentVariable("NORLANOR_COM1", "127.0.0.1:" & m_objBoard.Port)
+    End Sub
+
+    Private Function OpenTuner(ByVal eTuner As clsTunerBoard.Tuners) As clsTunerBoard
+        Dim objTuner As New clsTunerBoard(eTuner)
+        Assert.True(objTuner.Open(), "Open failed")
+        Return objTuner
+    End Function
+
+    Private Function WriteList(ByVal strName As String, ParamArray astrLines() As String) As String
+        Dim strPath As String = Path.Combine(m_strTemp, strName)
+        File.WriteAllLines(strPath, astrLines)
+        Return strPath
+    End Function
+
+    <Theory>
+    <InlineData("FMG", "A", Globals.Boards.FMG)>
+    <InlineData("XMG", "A", Globals.Boards.XMG)>
+    <InlineData("SIR", "A", Globals.Boards.SIR)>
+    <InlineData("FAM", "A", Globals.Boards.FAM)>
+    <InlineData("DAB", "A", Globals.Boards.DAB)>
+    <InlineData("FMG_T2", "A", Globals.Boards.FMG_Retro)>
+    <InlineData("XMG_T2", "B", Globals.Boards.XMG_Retro)>
+    <InlineData("XMG", "B", Globals.Boards.XMG)>
+    Public Sub Open_DetectsTheBoardKind(ByVal strKind As String, ByVal strTuner As String, ByVal eExpected As Globals.Boards)
+        If strTuner = "A" Then StartBoard("--a", strKind, "--version", "3.05") Else StartBoard("--a", "FMG", "--b", strKind, "--version", "3.05")
+        Dim objTuner As clsTunerBoard = OpenTuner(If(strTuner = "A", clsTunerBoard.Tuners.A, clsTunerBoard.Tuners.B))
+        Try
+            Assert.True(objTuner.Opened)
+            Assert.Equal(eExpected, objTuner.BoardType)
+            Assert.Equal("v3.05 HW02", objTuner.Version)
+        Finally
+            objTuner.Close()
+        End Try
+        Assert.False(objTuner.Opened)
+    End Sub
+
+    <Fact>
+    Public Sub Open_WithNoPortSetting_ReturnsFalse()
+        Dim objTuner As New clsTunerBoard(clsTunerBoard.Tuners.A)
+        Assert.False(objTuner.Open())
+        Assert.False(objTuner.Opened)
+        objTuner.Close()
+        Assert.True(objTuner.Send("*T'A'ON" & vbCr) < 0)
+    End Sub
+
+    <Fact>
+    Public Sub Open_WithNoTunerB_ReturnsFalse()
+        StartBoard("--a", "FMG", "--b", "none")
+        Dim objTuner As New clsTunerBoard(clsTunerBoard.Tuners.B)
+        Assert.False(objTuner.Open())
+        Assert.False(objTuner.Opened)
+    End Sub
+
+    ' Sends a low-speed configuration (with firmware pages and header), block 1 NAK'd once by the
+    ' board, then reads it back (block 1 arriving once with a bad CRC).
+    <Fact>
+    Public Sub SendConfig_ThenReceiveConfig_LowSpeed_GivesTheSameBlocks()
+        StartBoard("--a", "FMG", "--nak-block", "1")
+        Const intUsed As Integer = 700  ' three 264-byte blocks
+        Dim intSize As Integer = Math.Max(Math.Max(clsConfigData.c_intFirmwareStart + clsConfigData.c_intFirmwarePages * 264,
+                                                   clsConfigData.c_intFirmwareInfoStart + 264), 3 * 264)
+        Dim abytSent(intSize - 1) As Byte
+        For i As Integer = 0 To intSize - 1
+            abytSent(i) = CByte((i * 7 + 3) Mod 256)
+        Next
+
+        Dim objTuner As clsTunerBoard = OpenTuner(clsTunerBoard.Tuners.A)
+        Assert.True(objTuner.SendConfig(abytSent, intUsed))
+        objTuner.Close()
+
+        Dim abytRead(intSize - 1) As Byte
+        objTuner = OpenTuner(clsTunerBoard.Tuners.A)
+        Assert.True(objTuner.ReceiveConfig(abytRead))
+        objTuner.Reboot()
+        objTuner.Close()
+        For i As Integer = 0 To 3 * 264 - 1
+            Assert.Equal(abytSent(i), abytRead(i))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub SendConfig_ThenReceiveConfig_HighSpeed_GivesTheSameBlocks()
+        Globals.g_strDirectory = m_strTemp
+        Globals.g_objConfigData = New clsConfigData(Globals.Models.T2SIR, "")
+        StartBoard("--a", "SIR", "--version", "1.00", "--nak-block", "0")
+        Const intUsed As Integer = 1000  ' two 528-byte blocks
+        Dim intSize As Integer = Math.Max(clsConfigData.c_intFirmwareStartX + clsConfigData.intFirmwarePagesX * 528, 2 * 528)
+        Dim abytSent(intSize - 1) As Byte
+        For i As Integer = 0 To intSize - 1
+            abytSent(i) = CByte((i * 13 + 5) Mod 256)
+        Next
+
+        Dim objTuner As clsTunerBoard = OpenTuner(clsTunerBoard.Tuners.A)
+        Assert.True(objTuner.SendConfig(abytSent, intUsed))
+        objTuner.Close()
+
+        Dim abytRead(intSize - 1) As Byte
+        objTuner = OpenTuner(clsTunerBoard.Tuners.A)
+        Assert.True(objTuner.ReceiveConfig(abytRead))
+        objTuner.Close()
+        For i As Integer = 0 To 2 * 528 - 1
+            Assert.Equal(abytSent(i), abytRead(i))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub ReceiveConfig_FromATunerWithoutConfiguration_Fails()
+        StartBoard("--a", "FMG")
+        Dim abytRead(264 * 4 - 1) As Byte
+        Dim objTuner As clsTunerBoard = OpenTuner(clsTunerBoard.Tuners.A)
+        Assert.False(objTuner.ReceiveConfig(abytRead))
+        objTuner.Close()
+    End Sub
+
+    ' Saves the list as the forms do (Config/ChannelList.* under g_strDirectory).
+    Private Shared Sub SaveList(ByVal astrList() As String, ByVal strName As String, ByVal eType As Globals.g_intFileType)
+        QualifyFileName(strName, eType)
+        File.WriteAllLines(strName, astrList)
+    End Sub
+
+    <Fact>
+    Public Sub RetreiveXMChannelList_WritesTheXMList()
+        Globals.g_strDirectory = m_strTemp
+        StartBoard("--a", "FMG", "--b", "XMG", "--xm", WriteList("in.xm", "001 001 ""Preview""", "020 020 ""Hits 1"""))
+        Dim objTuner As clsTunerBoard = OpenTuner(clsTunerBoard.Tuners.B)
+        Dim astrList() As String = Nothing
+        Assert.True(objTuner.RetreiveXMChannelList(astrList))
+        objTuner.Close()
+        Assert.Equal({"001 001 ""Preview""", "020 020 ""Hits 1""", "000 000 """""}, astrList)
+
+        SaveList(astrList, Globals.cg_strXMChannelList, Globals.g_intFileType.XMChannelList)
+        Assert.True(File.Exists(Path.Combine(m_strTemp, "Config", "ChannelList.xm")))
+        Globals.FillXMChannelList()
+        Assert.Equal(2, Globals.g_listXMChannels.Count)
+        Assert.Equal("Hits 1", CType(Globals.g_listXMChannels(1), Globals.clsXMChannel).strName)
+    End Sub
+
+    <Fact>
+    Public Sub RetreiveSiriusChannelList_WritesTheSiriusList()
+        Globals.g_strDirectory = m_strTemp
+        StartBoard("--a", "SIR", "--sirius", WriteList("in.sir", "1,184,""Sirius Hits 1""", "184,52,""Hits, News"""))
+        Dim objTuner As clsTunerBoard = OpenTuner(clsTunerBoard.Tuners.A)
+        Dim astrList() As String = Nothing
+        Assert.True(objTuner.RetreiveSiriusChannelList(astrList))
+        objTuner.Close()
+        Assert.Equal({"1,184,""Sirius Hits 1""", "184,52,""Hits, News""", "0,0,"""""}, astrList)
+
+        SaveList(astrList, Globals.cg_strSiriusChannelList, Globals.g_intFileType.SiriusChannelList)
+        Assert.True(File.Exists(Path.Combine(m_strTemp, "Config", "ChannelList.sir")))
+        Globals.FillSiriusChannelList()
+        Assert.Equal(2, Globals.g_listSiriusChannels.Count)
+        Assert.Equal("Hits, News", CType(Globals.g_listSiriusChannels(1), Globals.clsSiriusChannel).strName)
+    End Sub
+
+    <Fact>
+    Public Sub RetreiveDABChannelList_WritesTheDABList()
+        Globals.g_strDirectory = m_strTemp
+        StartBoard("--a", "DAB", "--dab", WriteList("in.dab", "4097,0,""BBC National""", "4097,1,""Radio X"""))
+        Dim objTuner As clsTunerBoard = OpenTuner(clsTunerBoard.Tuners.A)
+        Dim astrList() As String = Nothing
+        Assert.True(objTuner.RetreiveDABChannelList(astrList))
+        objTuner.Close()
+        Assert.Equal({"4097,0,""BBC National""", "4097,1,""Radio X""", "0,0,"""""}, astrList)
+
+        SaveList(astrList, Globals.cg_strDABChannelList, Globals.g_intFileType.DABChannelList)
+        Assert.True(File.Exists(Path.Combine(m_strTemp, "Config", "ChannelList.dab")))
+        Globals.FillDABChannelList()
+        Assert.Equal(2, Globals.g_listDABChannels.Count)
+        Assert.True(CType(Globals.g_listDABChannels(1), Globals.clsDABChannel).boolIsSecondary)
+    End Sub
+
+    <Fact>
+    Public Sub Crcs_GiveTheirCheckValues()
+        Dim abytCheck() As Byte = Encoding.ASCII.GetBytes("123456789")
+        Assert.Equal(&H31C3, clsExternalComm.CalcCRC(abytCheck))
+        Assert.Equal(&H29B1, clsExternalComm.newCalcCRC(abytCheck))
+    End Sub
+
+End Class
