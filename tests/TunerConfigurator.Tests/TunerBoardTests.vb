@@ -17,6 +17,8 @@ Public Class TunerBoardTests
 
     Private ReadOnly m_strTemp As String = Path.Combine(Path.GetTempPath(), "tbt-" & Guid.NewGuid().ToString("N"))
     Private m_objBoard As BoardServer
+    Private ReadOnly m_strOldDirectory As String = Globals.g_strDirectory
+    Private ReadOnly m_objOldConfigData As clsConfigData = Globals.g_objConfigData
 
     Public Sub New()
         Directory.CreateDirectory(Path.Combine(m_strTemp, "Config"))
@@ -28,6 +30,8 @@ Public Class TunerBoardTests
     Public Sub Dispose() Implements IDisposable.Dispose
         If m_objBoard IsNot Nothing Then m_objBoard.Stop()
         Environment.SetEnvironmentVariable("NORLANOR_COM1", Nothing)
+        Globals.g_strDirectory = m_strOldDirectory
+        Globals.g_objConfigData = m_objOldConfigData
         Try
             Directory.Delete(m_strTemp, True)
         Catch ex As IOException
