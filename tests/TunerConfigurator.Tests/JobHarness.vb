@@ -46,7 +46,7 @@ Public Module Job
 
     ''' <summary>
     ''' Starts the program as Sub Main does (with the given stored model and view), then points it
-    ''' at a fresh copy of the shipped Config/ and Firmware/ folders.
+    ''' at a fresh copy of the shipped Config/ and Firmware/ folders (copied beside the tests).
     ''' </summary>
     Public Function Start(ByVal model As Models, Optional ByVal boolAdvanced As Boolean = True, Optional ByVal args As String() = Nothing) As fclsMain
         Dim key = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\NorlaNor\Tuner Configurator")
@@ -56,7 +56,7 @@ Public Module Job
         Dim strDir As String = Path.Combine(Path.GetTempPath(), "tcjob-" & Guid.NewGuid().ToString("N"))
         For Each strSub As String In {"Config", "Firmware"}
             Directory.CreateDirectory(Path.Combine(strDir, strSub))
-            For Each strFile As String In Directory.GetFiles(Path.Combine(g_strDirectory, strSub))
+            For Each strFile As String In Directory.GetFiles(Path.Combine(Path.GetDirectoryName(GetType(Job).Assembly.Location), strSub))
                 File.Copy(strFile, Path.Combine(strDir, strSub, Path.GetFileName(strFile)))
             Next
         Next
