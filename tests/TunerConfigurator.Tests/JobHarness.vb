@@ -12,6 +12,7 @@ Imports System.Threading
 Public Module Job
     Private ReadOnly m_queue As New BlockingCollection(Of Action)
     Private m_thread As Thread
+    Private m_objBoard As TunerBoard.BoardServer
 
     ''' <summary>Runs body on the UI thread and rethrows what it throws.</summary>
     Public Sub Run(ByVal body As Action)
@@ -33,6 +34,9 @@ Public Module Job
                             Catch ex As Exception
                                 objError = ex
                             Finally
+                                If m_objBoard IsNot Nothing Then m_objBoard.Stop()
+                                m_objBoard = Nothing
+                                Environment.SetEnvironmentVariable("NORLANOR_COM1", Nothing)
                                 For Each f As Form In New ArrayList(Application.OpenForms)
                                     f.Dispose()
                                 Next
@@ -64,6 +68,20 @@ Public Module Job
         Return g_objMain
     End Function
 
+    ''' <summary>
+    ''' Starts the stand-in tuner board (stubs/TunerBoard) with these options on a free port, its
+    ''' state in the job's folder and the sample channel lists, and points COM1 at it. It stops
+    ''' when the job ends.
+    ''' </summary>
+    Public Sub Board(ParamArray args() As String)
+        Dim strLists As String = AppDomain.CurrentDomain.BaseDirectory
+        m_objBoard = New TunerBoard.BoardServer(TunerBoard.BoardOptions.Parse(args.Concat({"--port", "0",
+            "--state", Path.Combine(g_strDirectory, "Board"), "--xm", Path.Combine(strLists, "ChannelList.xm"),
+            "--sirius", Path.Combine(strLists, "ChannelList.sir"), "--dab", Path.Combine(strLists, "ChannelList.dab")}).ToArray()))
+        m_objBoard.Start()
+        Environment.SetEnvironmentVariable("NORLANOR_COM1", "127.0.0.1:" & m_objBoard.Port)
+    End Sub
+
     ''' <summary>The pages the main window shows now, by their text.</summary>
     Public Function Tabs(ByVal frmMain As fclsMain) As String
         Return String.Join(",", frmMain.tclMain.TabPages.Cast(Of TabPage)().Select(Function(p) p.Text))
@@ -71,8 +89,8 @@ Public Module Job
 End Module
 
 ''' <summary>
-''' While it lives, closes every modal form that opens with the result its answer gives, and keeps
-''' the caption of each, in order.
+''' While it lives, closes every modal form that opens with the result its answer gives (None: not
+''' yet), and keeps the caption of each, in order.
 ''' </summary>
 Public Class Dialogs
     Implements IDisposable
@@ -90,8 +108,10 @@ Public Class Dialogs
     Private Sub Poll(ByVal sender As Object, ByVal e As EventArgs)
         For Each f As Form In Application.OpenForms
             If f.Modal AndAlso f.Visible Then
+                Dim eResult As DialogResult = m_objAnswer(f)
+                If eResult = DialogResult.None Then Exit For
                 Captions.Add(f.Text)
-                f.DialogResult = m_objAnswer(f)
+                f.DialogResult = eResult
                 Exit For
             End If
         Next

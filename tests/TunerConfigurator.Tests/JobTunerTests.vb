@@ -1,0 +1,167 @@
+Imports System.IO
+
+''' <summary>
+''' The jobs that talk to the tuners (J7, J11, J12, J13, J17, J18), each from the program's own
+''' start with the stand-in tuner board on COM1.
+''' </summary>
+Public Class JobTunerTests
+
+    ' Answers the tuner choice with the given button and every message box with OK.
+    Private Shared Function Choose(ByVal strTuner As String) As Func(Of Form, DialogResult)
+        Return Function(f)
+                   Dim dlgChoose = TryCast(f, fclsChooseTuner)
+                   If dlgChoose IsNot Nothing Then
+                       dlgChoose.rdoTunerA.Checked = (strTuner = "A")
+                       dlgChoose.rdoTunerB.Checked = (strTuner = "B")
+                       dlgChoose.rdoBoth.Checked = (strTuner = "both")
+                   End If
+                   Return DialogResult.OK
+               End Function
+    End Function
+
+    <Fact>
+    Public Sub J13_J12_SendToBothTunersThenRetrieveTheSameConfiguration()
+        Job.Run(Sub()
+                    Dim frmMain = Job.Start(Models.T2DFG)
+                    Job.Board("--a", "FMG", "--b", "XMG")
+                    frmMain.LoadFile("Sent")
+                    frmMain.mnuViewConfig.PerformClick()
+                    frmMain.cbxConfigModel.SelectedIndex = 2
+                    frmMain.chkConfigAutoOn.Checked = True
+                    frmMain.mnuViewUpdateSystem.PerformClick()
+                    Using objDialogs As New Dialogs(Choose("both"))
+                        frmMain.btnUpdateSystem.PerformClick()
+                        Assert.Equal({"Select Tuner to Update", "Download Update to Tuner"}, objDialogs.Captions)
+                    End Using
+                    Assert.True(File.Exists(Path.Combine(g_strDirectory, "Board", "TunerB.cfg")))
+
+                    ' J12: a new configuration, then the tuners' one read back over it.
+                    frmMain.mnuViewStart.PerformClick()
+                    frmMain.LoadFile("Other")
+                    File.Delete(Path.Combine(g_strDirectory, "Config", "Sent.t2gc"))
+                    frmMain.mnuViewStart.PerformClick()
+                    Using objDialogs As New Dialogs(Choose("both"))
+                        frmMain.btnStartRetrieve.PerformClick()
+                        Assert.Equal({"Select Tuner to Load Configuration from"}, objDialogs.Captions)
+                    End Using
+                    Assert.Equal(Models.T2FXG, g_objConfigData.Model)
+                    Assert.True(g_objConfigData.ConfigFM.boolAutoOn)
+                    Assert.Equal("NorlaNor Tuner Configurator -- Sent", frmMain.Text)
+                    Assert.True(File.Exists(Path.Combine(g_strDirectory, "Config", "Sent.t2gc")))
+                    Assert.Same(frmMain.tabConfig, frmMain.tclMain.SelectedTab)
+                End Sub)
+    End Sub
+
+    <Theory>
+    <InlineData("FMG_T2", "Tuner Version Error")>
+    <InlineData("none", "Error communicating with Tuner")>
+    Public Sub J12_RetrieveRefusesAT2ModeBoardAndReportsNoTuner(ByVal strKind As String, ByVal strCaption As String)
+        Job.Run(Sub()
+                    Dim frmMain = Job.Start(Models.T2DFG)
+                    If strKind <> "none" Then Job.Board("--a", strKind)
+                    frmMain.LoadFile("Kept")
+                    frmMain.mnuViewStart.PerformClick()
+                    Using objDialogs As New Dialogs(Choose("A"))
+                        frmMain.btnStartRetrieve.PerformClick()
+                        Assert.Equal(strCaption, objDialogs.Captions.Last())
+                    End Using
+                    Assert.Equal("Kept", g_objConfigData.Description)
+                End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub J13_UpdateSystemRefusesABoardOfAnotherModel()
+        Job.Run(Sub()
+                    Dim frmMain = Job.Start(Models.T2DFG)
+                    Job.Board("--a", "SIR")
+                    frmMain.LoadFile("Fm")
+                    frmMain.mnuViewUpdateSystem.PerformClick()
+                    Using objDialogs As New Dialogs(Choose("A"))
+                        frmMain.btnUpdateSystem.PerformClick()
+                        Assert.Equal("Error communicating with Tuner", objDialogs.Captions.Last())
+                    End Using
+                    Assert.False(File.Exists(Path.Combine(g_strDirectory, "Board", "TunerA.cfg")))
+                End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub J07_RetrieveSiriusAndDabChannelLists()
+        Job.Run(Sub()
+                    Dim frmMain = Job.Start(Models.T2SIR)
+                    Job.Board("--a", "SIR")
+                    frmMain.LoadFile("Sirius")
+                    frmMain.cbxConfigModel.SelectedIndex = 3
+                    frmMain.mnuViewPresetsFM.PerformClick()
+                    Using objDialogs As New Dialogs()
+                        frmMain.btnPresetInfoRetrieve.PerformClick()
+                    End Using
+                    Assert.Equal(6, File.ReadAllLines(Path.Combine(g_strDirectory, "Config", "ChannelList.sir")).Length)
+                    Assert.Equal(6, frmMain.cbxPresetInfoStationSirius.Items.Count)
+                End Sub)
+        Job.Run(Sub()
+                    Dim frmMain = Job.Start(Models.T2DAB)
+                    Job.Board("--a", "DAB")
+                    frmMain.LoadFile("Dab")
+                    frmMain.cbxConfigModel.SelectedIndex = 5
+                    frmMain.mnuViewPresetsFM.PerformClick()
+                    Using objDialogs As New Dialogs()
+                        frmMain.btnPresetInfoRetrieve.PerformClick()
+                    End Using
+                    Assert.Equal(5, File.ReadAllLines(Path.Combine(g_strDirectory, "Config", "ChannelList.dab")).Length)
+                    Assert.Equal(5, frmMain.cbxPresetInfoStationDAB.Items.Count)
+                End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub J11_RetrieveTheXMChannelList()
+        Job.Run(Sub()
+                    Dim frmMain = Job.Start(Models.T2DXG)
+                    Job.Board("--a", "FMG", "--b", "XMG")
+                    frmMain.LoadFile("Xm")
+                    frmMain.cbxConfigModel.SelectedIndex = 2
+                    frmMain.mnuViewPresetsXM.PerformClick()
+                    Using objDialogs As New Dialogs()
+                        frmMain.btnXMPresetRetrieve.PerformClick()
+                    End Using
+                    Assert.Equal(6, File.ReadAllLines(Path.Combine(g_strDirectory, "Config", "ChannelList.xm")).Length)
+                    Assert.Contains("The Pulse", frmMain.cboXMPresetInfoName.Items.Cast(Of Object)().Select(Function(o) o.ToString()).ToArray()(3))
+                End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub J17_AboutListsTheTunersAndFirmware()
+        Job.Run(Sub()
+                    Dim frmMain = Job.Start(Models.T2DFG)
+                    Job.Board("--a", "FMG", "--b", "XMG", "--version", "3.05")
+                    Dim strHardware As String = "", strFirmware As String = ""
+                    Using objDialogs As New Dialogs(Function(f)
+                                                        strHardware = DirectCast(f, fclsSplash).lblHardware.Text
+                                                        strFirmware = DirectCast(f, fclsSplash).lblTransparentFirmware.Text
+                                                        Return If(strHardware.Contains("Tuner-B"), DialogResult.OK, DialogResult.None)
+                                                    End Function)
+                        frmMain.mnuHelpAbout.PerformClick()
+                    End Using
+                    Assert.Contains("Tuner-A T2G-FM v3.05 HW02", strHardware)
+                    Assert.Contains("Tuner-B T2G-XM v3.05 HW02", strHardware)
+                    Assert.Contains("NV-T2DAB:  v1.14", strFirmware)
+                End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub J18_TestWindowLogsRepliesAndUpdatesTheTuner()
+        Job.Run(Sub()
+                    Dim frmMain = Job.Start(Models.T2DFG, args:={"/inhouse"})
+                    Assert.True(frmMain.mnuViewTest.Visible)
+                    Job.Board("--a", "FMG", "--b", "XMG")
+                    frmMain.mnuViewTest.PerformClick()
+                    Dim frmTest = Application.OpenForms.OfType(Of fclsTest)().Single()
+                    frmTest.chkTunerAOnly.Checked = True
+                    frmTest.btnGetTestStatus.PerformClick()
+                    Assert.Contains("PASSED", frmTest.rtbLog.Text)
+                    frmTest.btnUpdateTuner.PerformClick()
+                    Assert.Equal("NorlaNor Tuner Configurator -- Cincinnati, OH", frmMain.Text)
+                    Assert.True(File.Exists(Path.Combine(g_strDirectory, "Board", "TunerA.cfg")))
+                End Sub)
+    End Sub
+
+End Class
