@@ -56,7 +56,7 @@ Public Module Job
         Dim strDir As String = Path.Combine(Path.GetTempPath(), "tcjob-" & Guid.NewGuid().ToString("N"))
         For Each strSub As String In {"Config", "Firmware"}
             Directory.CreateDirectory(Path.Combine(strDir, strSub))
-            For Each strFile As String In Directory.GetFiles(Path.Combine(g_strDirectory, strSub))
+            For Each strFile As String In Directory.GetFiles(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, strSub))
                 File.Copy(strFile, Path.Combine(strDir, strSub, Path.GetFileName(strFile)))
             Next
         Next
