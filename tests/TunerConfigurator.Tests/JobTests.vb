@@ -17,6 +17,125 @@ Public Class JobTests
                 End Sub)
     End Sub
 
+    ''' <summary>The configuration as its file in Config/ holds it now.</summary>
+    Private Shared Function Saved(ByVal strName As String) As clsConfigData
+        Dim objData As New clsConfigData(Models.T2DFG, "")
+        Assert.True(objData.Open(Path.Combine(g_strDirectory, "Config", strName & ".t2gc")))
+        Return objData
+    End Function
+
+    ''' <summary>Moves a slider as the user does: the value, then its Scroll event.</summary>
+    Private Shared Sub Slide(ByVal tbc As TrackBar, ByVal intValue As Integer)
+        tbc.Value = intValue
+        GetType(TrackBar).GetMethod("OnScroll", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(tbc, {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>Answers a fclsPromptString with the given text and every other dialog with Yes/OK.</summary>
+    Private Shared Function Answer(ByVal strText As String) As Func(Of Form, DialogResult)
+        Return Function(f)
+                   If TypeOf f Is fclsPromptString Then
+                       DirectCast(f, fclsPromptString).txtText.Text = strText
+                       Return DialogResult.OK
+                   End If
+                   Return If(f.GetType().Name = "MessageBoxForm", DialogResult.Yes, DialogResult.OK)
+               End Function
+    End Function
+
+    <Fact>
+    Public Sub J02_LoadOpensOrCreatesAConfiguration()
+        Job.Run(Sub()
+                    Dim frmMain = Job.Start(Models.T2DFG)
+                    frmMain.LoadFile("Brand New")
+                    Assert.Equal("NorlaNor Tuner Configurator -- Brand New", frmMain.Text)
+                    Assert.Same(frmMain.tabConfig, frmMain.tclMain.SelectedTab)
+
+                    frmMain.LoadFile("Cincinnati, OH")
+                    Assert.Equal("NorlaNor Tuner Configurator -- Cincinnati, OH", frmMain.Text)
+                    Assert.Equal(Saved("Cincinnati, OH").Model, g_objConfigData.Model)
+                    Assert.True(frmMain.cbxConfigModel.Enabled)
+
+                    Dim strLocked = Path.Combine(g_strDirectory, "Config", "Locked.t2gc")
+                    File.Copy(Path.Combine(g_strDirectory, "Config", "Cincinnati, OH.t2gc"), strLocked)
+                    File.SetAttributes(strLocked, FileAttributes.ReadOnly)
+                    frmMain.LoadFile("Locked")
+                    Assert.Equal("NorlaNor Tuner Configurator -- Locked (Read-Only)", frmMain.Text)
+                    Assert.False(frmMain.cbxConfigModel.Enabled)
+                    Assert.False(frmMain.btnConfigReset.Enabled)
+                End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub J03_EditsAreSavedAtOnceAndSaveAsWritesANewFile()
+        Job.Run(Sub()
+                    Dim frmMain = Job.Start(Models.T2DFG)
+                    frmMain.LoadFile("Edits")
+                    frmMain.chkConfigAutoOn.Checked = True
+                    Assert.True(Saved("Edits").ConfigFM.boolAutoOn)
+
+                    g_objConfigData.ConfigFM.boolAuxEnabled = True
+                    frmMain.mnuFileSave.PerformClick()
+                    Assert.True(Saved("Edits").ConfigFM.boolAuxEnabled)
+
+                    Dim strCopy = Path.Combine(g_strDirectory, "Config", "Copy.t2gc")
+                    Using objDialogs As New Dialogs(Function(f) SaveFileAs(f, strCopy))
+                        frmMain.mnuFileSaveAs.PerformClick()
+                    End Using
+                    Assert.True(Saved("Copy").ConfigFM.boolAutoOn)
+                    Assert.Equal("NorlaNor Tuner Configurator -- Copy", frmMain.Text)
+                    frmMain.chkConfigAutoOn.Checked = False
+                    Assert.False(Saved("Copy").ConfigFM.boolAutoOn)
+                    Assert.True(Saved("Edits").ConfigFM.boolAutoOn)
+                End Sub)
+    End Sub
+
+    ''' <summary>Answers Mono's file dialog: types the name and presses its Save button.</summary>
+    Private Shared Function SaveFileAs(ByVal f As Form, ByVal strFile As String) As DialogResult
+        Dim ctls = AllControls(f)
+        ctls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = strFile
+        ctls.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Save").PerformClick()
+        Return DialogResult.OK
+    End Function
+
+    Private Shared Function AllControls(ByVal c As Control) As List(Of Control)
+        Dim lst As New List(Of Control)
+        For Each child As Control In c.Controls
+            lst.Add(child)
+            lst.AddRange(AllControls(child))
+        Next
+        Return lst
+    End Function
+
+    <Fact>
+    Public Sub J04_ConfigTabEditsLandInTheConfiguration()
+        Job.Run(Sub()
+                    Dim frmMain = Job.Start(Models.T2DFG, True)
+                    frmMain.LoadFile("Tuned")
+                    frmMain.cbxConfigNorlaNorNetTunerA.SelectedIndex = 2
+                    Assert.False(frmMain.nudConfigFMMin.Enabled)
+                    frmMain.cbxConfigRegion.SelectedIndex = 4
+                    Assert.True(frmMain.nudConfigFMMin.Enabled)
+                    frmMain.nudConfigFMMin.Value = 88.1D
+                    frmMain.nudConfigAMMax.Value = 1600
+                    Slide(frmMain.tbcConfigAudioLevel, 3)
+                    Dim objSaved = Saved("Tuned")
+                    Assert.Equal(3, objSaved.ConfigFM.bytSource(0))
+                    Assert.Equal(clsConfigData.clsConfigFM.Regions.Custom, CType(objSaved.ConfigFM.bytRegion, clsConfigData.clsConfigFM.Regions))
+                    Assert.Equal(8810, objSaved.ConfigFM.intFMMin)
+                    Assert.Equal(1600, objSaved.ConfigFM.intAMMax)
+                    Assert.Equal(3, objSaved.ConfigFM.intOutputLevel)
+
+                    frmMain.btnConfigReset.PerformClick()
+                    objSaved = Saved("Tuned")
+                    Assert.Equal(0, objSaved.ConfigFM.intOutputLevel)
+                    Assert.Equal(8790, objSaved.ConfigFM.intFMMin)
+                    Assert.Equal(0, frmMain.cbxConfigRegion.SelectedIndex)
+                    Assert.Equal("0 dB", frmMain.txtConfigAudioLevel.Text)
+
+                    frmMain.cbxConfigModel.SelectedIndex = 2
+                    Assert.Equal(Models.T2FXG, Saved("Tuned").Model)
+                End Sub)
+    End Sub
+
     <Fact>
     Public Sub J14_AdvancedViewChangesTheTabsPerModelAndIsRemembered()
         Job.Run(Sub()
