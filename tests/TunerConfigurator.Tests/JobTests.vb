@@ -137,6 +137,81 @@ Public Class JobTests
     End Sub
 
     <Fact>
+    Public Sub J05_AmFmWxPresetsAreEditedAndSaved()
+        Job.Run(Sub()
+                    Dim frmMain = Job.Start(Models.T2DFG, True)
+                    frmMain.LoadFile("Presets")
+                    frmMain.mnuViewPresetsFM.PerformClick()
+                    Using objDialogs As New Dialogs(Answer("Road Trip"))
+                        frmMain.btnPresetBankAdd.PerformClick()
+                        Assert.Equal({"New Preset Bank"}, objDialogs.Captions)
+                    End Using
+                    Assert.Equal("Road Trip", Saved("Presets").strPresetBankFM(1))
+                    Assert.Equal(20, frmMain.lvwPresets.Items.Count)
+
+                    frmMain.lvwPresets.Items(11).Selected = True
+                    frmMain.cbxPresetInfoBand.SelectedIndex = 1
+                    frmMain.txtPresetInfoName.Text = "WLW"
+                    frmMain.nudPresetInfoFrequency.Value = 700
+                    Slide(frmMain.tbcPresetInfoLevel, 2)
+                    Dim objPreset = Saved("Presets").PresetFM(1, 1)
+                    Assert.Equal("WLW", objPreset.strName)
+                    Assert.Equal(clsConfigData.clsPresetFM.Bands.AM, objPreset.bytBand)
+                    Assert.Equal(700, objPreset.intFreq)
+                    Assert.Equal(2, objPreset.intVolume)
+                    Assert.Equal("700", frmMain.lvwPresets.Items(11).SubItems(4).Text)
+
+                    frmMain.btnPresetInfoErase.PerformClick()
+                    Assert.Equal("", Saved("Presets").PresetFM(1, 1).strName)
+
+                    frmMain.btnPresetReset.PerformClick()
+                    Assert.Equal("", Saved("Presets").strPresetBankFM(1))
+                    Assert.Equal(10, frmMain.lvwPresets.Items.Count)
+                End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub J06_SiriusAndDabPresetsTakeStationsFromTheChannelLists()
+        Job.Run(Sub()
+                    Dim frmMain = Job.Start(Models.T2SIR, True)
+                    File.WriteAllLines(Path.Combine(g_strDirectory, "Config", "ChannelList.sir"), {"184,52,""Hits""", "7,9,""Jazz"""})
+                    File.WriteAllLines(Path.Combine(g_strDirectory, "Config", "ChannelList.dab"), {"4097,1,""Radio""", "12,0,""News"""})
+                    frmMain.LoadFile("Satellite")
+                    frmMain.cbxConfigModel.SelectedIndex = 3
+                    frmMain.mnuViewPresetsFM.PerformClick()
+                    Assert.Equal({"", "SR184: Hits", "SR7: Jazz"}, frmMain.cbxPresetInfoStationSirius.Items.Cast(Of String)())
+
+                    frmMain.lvwPresets.Items(0).Selected = True
+                    frmMain.txtPresetInfoName.Text = "WVXU"
+                    frmMain.nudPresetInfoFrequency.Value = 91.7D
+                    frmMain.lvwPresets.Items(1).Selected = True
+                    frmMain.cbxPresetInfoBand.SelectedIndex = 2
+                    frmMain.cbxPresetInfoStationSirius.SelectedIndex = 2
+                    frmMain.chkPresetInfoFavorite.Checked = True
+                    Dim objSaved = Saved("Satellite")
+                    Assert.Equal("WVXU", objSaved.PresetX(0, 0).strName)
+                    Assert.Equal(91700, objSaved.PresetX(0, 0).intFreq)
+                    Assert.Equal("Jazz", objSaved.PresetX(0, 1).strName)
+                    Assert.Equal(clsConfigData.clsPresetX.Bands.SIRIUS, objSaved.PresetX(0, 1).bytBand)
+                    Assert.Equal(7 + 9 * 65536, objSaved.PresetX(0, 1).intFreq)
+                    Assert.True(objSaved.PresetX(0, 1).boolIsFavorite)
+
+                    frmMain.mnuViewConfig.PerformClick()
+                    frmMain.cbxConfigModel.SelectedIndex = 5
+                    frmMain.mnuViewPresetsFM.PerformClick()
+                    frmMain.lvwPresets.Items(2).Selected = True
+                    frmMain.cbxPresetInfoBand.SelectedIndex = 1
+                    frmMain.cbxPresetInfoStationDAB.SelectedIndex = 1
+                    objSaved = Saved("Satellite")
+                    Assert.Equal(Models.T2DAB, objSaved.Model)
+                    Assert.Equal("Radio", objSaved.PresetX(0, 2).strName)
+                    Assert.Equal(clsConfigData.clsPresetX.Bands.DAB, objSaved.PresetX(0, 2).bytBand)
+                    Assert.Equal(4097, objSaved.PresetX(0, 2).intEnsembleId)
+                    Assert.True(objSaved.PresetX(0, 2).boolIsSecondary)
+                End Sub)
+    End Sub
+
+    <Fact>
     Public Sub J14_AdvancedViewChangesTheTabsPerModelAndIsRemembered()
         Job.Run(Sub()
                     Dim frmMain = Job.Start(Models.T2DFG, True)
