@@ -493,10 +493,10 @@ Partial Public Class fclsMain
                     Dim XMChannel As clsXMChannel
                     For Each XMChannel In g_listXMChannels
                         ' If no SID matches, the loop variable is left on the last channel, or
-                        ' Nothing for an empty list, so the match is checked again below.
+                        ' Nothing for an empty list, so the match is checked again below, Nothing first.
                         If XMChannel.bytSid = g_objConfigData.PresetXM(iBank, iPreset).bytSID Then Exit For
                     Next
-                    If IsSomething(XMChannel) And XMChannel.bytSid = g_objConfigData.PresetXM(iBank, iPreset).bytSID Then
+                    If IsSomething(XMChannel) AndAlso XMChannel.bytSid = g_objConfigData.PresetXM(iBank, iPreset).bytSID Then
                         lvi.SubItems(2).Text = XMChannel.strName
                         lvi.SubItems(3).Text = CInt(XMChannel.bytChannelNumber)
                     End If
@@ -508,7 +508,7 @@ Partial Public Class fclsMain
                     lvi.SubItems(5).Text = tbcXMPresetInfoLevel.Value.ToString("+#0 dB;-#0 dB;0 dB")
                     ' Storing the SID in the low bits lets the row carry its channel without
                     ' another lookup.
-                    lvi.Tag = iTag + CInt(XMChannel.bytSid)
+                    lvi.Tag = iTag + CInt(g_objConfigData.PresetXM(iBank, iPreset).bytSID)
                 Else
                     lvi.SubItems(2).Text = ""
                     lvi.SubItems(3).Text = ""
