@@ -381,7 +381,7 @@ Partial Public Class fclsMain
                 topMargin += fontHeader.GetHeight(ev.Graphics)
 
                 strMessage = "          Region: " + _
-                      Me.cbxConfigRegion.SelectedItem.ToString()
+                      Me.cbxConfigRegion.Text
                 ev.Graphics.DrawString(strMessage, fontMain, Brushes.Black, _
                    myleft, topMargin, New StringFormat)
                 ' Next line
@@ -389,7 +389,7 @@ Partial Public Class fclsMain
 
                 If g_boolAdvancedView Then
                     strMessage = "    Pre-Emphasis: " + _
-                          Me.cbxConfigPreEmphasis.SelectedItem.ToString()
+                          Me.cbxConfigPreEmphasis.Text
                     ev.Graphics.DrawString(strMessage, fontMain, Brushes.Black, _
                        myleft, topMargin, New StringFormat)
                     ' Next line
@@ -529,7 +529,7 @@ Partial Public Class fclsMain
                     topMargin += fontHeader.GetHeight(ev.Graphics)
 
                     strMessage = "   WX Seek Level: " + _
-                          Me.cbxConfigTuningLevelWX.SelectedItem.ToString()
+                          Me.cbxConfigTuningLevelWX.Text
                     ev.Graphics.DrawString(strMessage, fontMain, Brushes.Black, _
                        myleft, topMargin, New StringFormat)
                     ' Next line
