@@ -212,6 +212,149 @@ Public Class JobTests
     End Sub
 
     <Fact>
+    Public Sub J08_CategoriesAreAddedRenamedSwitchedAndDeleted()
+        Job.Run(Sub()
+                    Dim frmMain = Job.Start(Models.T2DFG, True)
+                    frmMain.LoadFile("Categories")
+                    frmMain.mnuViewCategories.PerformClick()
+                    Using objDialogs As New Dialogs(Answer("Jazz"))
+                        frmMain.btnCategoryAdd.PerformClick()
+                    End Using
+                    Assert.Equal("Jazz", Saved("Categories").strCategory(1))
+                    frmMain.lvwCategories.Items(0).Selected = True
+                    Using objDialogs As New Dialogs(Answer("Smooth Jazz"))
+                        frmMain.btnCategoryRename.PerformClick()
+                    End Using
+                    Assert.Equal("Smooth Jazz", Saved("Categories").strCategory(1))
+                    frmMain.btnCategoryOnOff.PerformClick()
+                    Assert.Equal("Off", frmMain.lvwCategories.Items(0).SubItems(1).Text)
+                    Assert.Equal(0, Saved("Categories").bytCategoryStatus(1) And clsConfigData.CategoryStatus.maskDisplay)
+
+                    ' In use, as a loaded file may have it: deleting asks first.
+                    g_objConfigData.FreqTables.FMFreqTable(84).CategoryAdd(CType(1, clsConfigData.clsFreqTables.clsFreqTableEntry.Categories))
+                    g_objConfigData.CategoryStatusUpdate()
+                    Using objDialogs As New Dialogs(Function(f) DialogResult.No)
+                        frmMain.btnCategoryDelete.PerformClick()
+                        Assert.Equal({"Category Delete"}, objDialogs.Captions)
+                    End Using
+                    Assert.Equal("Smooth Jazz", g_objConfigData.strCategory(1))
+                    Using objDialogs As New Dialogs(Function(f) DialogResult.Yes)
+                        frmMain.btnCategoryDelete.PerformClick()
+                    End Using
+                    Assert.Equal("", Saved("Categories").strCategory(1))
+                    Assert.Equal(0, Saved("Categories").FreqTables.FMFreqTable(84).bytCategory(0))
+                    Assert.Equal(0, frmMain.lvwCategories.Items.Count)
+                End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub J09_FmAndAmFrequenciesAreNamedCategorisedAndCleared()
+        Job.Run(Sub()
+                    Dim frmMain = Job.Start(Models.T2DFG, True)
+                    frmMain.LoadFile("Frequencies")
+                    For Each strCat As String In {"News", "Talk"}
+                        Using objDialogs As New Dialogs(Answer(strCat))
+                            frmMain.mnuViewCategories.PerformClick()
+                            frmMain.btnCategoryAdd.PerformClick()
+                        End Using
+                    Next
+                    frmMain.ViewFmFrequenciesMenu.PerformClick()
+                    ' 87.9 by 0.2: row 19 is 91.7 MHz, table slot (9170 - 8750) \ 5 = 84.
+                    frmMain.lvwFM.Items(19).Selected = True
+                    frmMain.txtFMInfoName.Text = "WVXU"
+                    frmMain.cbxFMInfoCat1.SelectedIndex = 0
+                    frmMain.cbxFMInfoCat2.SelectedIndex = 1
+                    Dim objEntry = Saved("Frequencies").FreqTables.FMFreqTable(84)
+                    Assert.Equal("WVXU", objEntry.strDesc)
+                    Assert.Equal({1, 2, 0, 0}, objEntry.bytCategory.Select(Function(b) CInt(b)))
+                    Assert.Equal("Talk", frmMain.lvwFM.Items(19).SubItems(4).Text)
+                    frmMain.btnFMInfoClear.PerformClick()
+                    Assert.Equal("", Saved("Frequencies").FreqTables.FMFreqTable(84).strDesc)
+                    Assert.Equal(0, Saved("Frequencies").FreqTables.FMFreqTable(84).bytCategory(0))
+
+                    frmMain.mnuViewAMFreqs.PerformClick()
+                    ' 530 by 10: row 17 is 700 kHz, table slot 700 - 522.
+                    frmMain.lvwAM.Items(17).Selected = True
+                    frmMain.txtAMInfoName.Text = "WLW"
+                    frmMain.cbxAMInfoCat1.SelectedIndex = 1
+                    objEntry = Saved("Frequencies").FreqTables.AMFreqTable(178)
+                    Assert.Equal("WLW", objEntry.strDesc)
+                    Assert.Equal(2, objEntry.bytCategory(0))
+                    Assert.Equal("Talk", frmMain.lvwAM.Items(17).SubItems(3).Text)
+                    frmMain.btnAMInfoClear.PerformClick()
+                    Assert.Equal("", Saved("Frequencies").FreqTables.AMFreqTable(178).strDesc)
+                End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub J10_XmPresetsTakeChannelsByNameAndShowWithoutAList()
+        Job.Run(Sub()
+                    Dim frmMain = Job.Start(Models.T2DXG)
+                    Dim strList = Path.Combine(g_strDirectory, "Config", "ChannelList.xm")
+                    File.WriteAllLines(strList, {"012 034 ""Hits""", "020 045 ""Jazz"""})
+                    frmMain.LoadFile("XM")
+                    frmMain.cbxConfigModel.SelectedIndex = 1
+                    frmMain.mnuViewPresetsXM.PerformClick()
+                    Using objDialogs As New Dialogs(Answer("Drive"))
+                        frmMain.btnXMPresetBankAdd.PerformClick()
+                    End Using
+                    Assert.Equal("Drive", Saved("XM").strPresetBankXM(1))
+                    frmMain.lvwXMPresets.Items(10).Selected = True
+                    frmMain.cboXMPresetInfoName.SelectedIndex = 2
+                    frmMain.chkXMPresetInfoMono.Checked = True
+                    Slide(frmMain.tbcXMPresetInfoLevel, -2)
+                    Dim objPreset = Saved("XM").PresetXM(1, 0)
+                    Assert.Equal("Jazz", objPreset.strName)
+                    Assert.Equal(45, objPreset.bytSID)
+                    Assert.True(objPreset.boolMono)
+                    Assert.Equal(-2, objPreset.intVolume)
+                    Assert.Equal("20", frmMain.lvwXMPresets.Items(10).SubItems(3).Text)
+
+                    ' A named preset and no channel list: the page still fills.
+                    File.Delete(strList)
+                    frmMain.mnuViewStart.PerformClick()
+                    frmMain.mnuViewPresetsXM.PerformClick()
+                    Assert.Equal(20, frmMain.lvwXMPresets.Items.Count)
+                    Assert.Equal("Yes", frmMain.lvwXMPresets.Items(10).SubItems(4).Text)
+                    Assert.Equal(10 * 256 + 45, CInt(frmMain.lvwXMPresets.Items(10).Tag))
+
+                    frmMain.lvwXMPresets.Items(10).Selected = True
+                    frmMain.btnXMPresetInfoErase.PerformClick()
+                    Assert.Equal("", Saved("XM").PresetXM(1, 0).strName)
+                    frmMain.btnXMPresetReset.PerformClick()
+                    Assert.Equal("", Saved("XM").strPresetBankXM(1))
+                    Assert.Equal(10, frmMain.lvwXMPresets.Items.Count)
+                End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub J15_PrintDrawsEveryPageForEveryModel()
+        For Each objModel As Models In ModelSupportedList
+            Job.Run(Sub()
+                        Dim frmMain = Job.Start(objModel, True)
+                        g_objConfigData.strPresetBankFM(1) = "Second"
+                        g_objConfigData.PresetFM(1, 0).strName = "WLW"
+                        Dim objType = GetType(fclsMain)
+                        Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+                        objType.GetField("m_intPrintPage", flags).SetValue(frmMain, 1)
+                        objType.GetField("m_intPrintBank", flags).SetValue(frmMain, 0)
+                        Dim intPages As Integer = 0
+                        Using bmp As New Bitmap(850, 1100)
+                            Using g = Graphics.FromImage(bmp)
+                                Dim ev As Printing.PrintPageEventArgs
+                                Do
+                                    ev = New Printing.PrintPageEventArgs(g, New Rectangle(100, 100, 650, 900), New Rectangle(0, 0, 850, 1100), New Printing.PageSettings())
+                                    objType.GetMethod("pd_PrintPage", flags).Invoke(frmMain, {Nothing, ev})
+                                    intPages += 1
+                                Loop While ev.HasMorePages AndAlso intPages < 20
+                            End Using
+                        End Using
+                        Assert.Equal(2, intPages)
+                    End Sub)
+        Next
+    End Sub
+
+    <Fact>
     Public Sub J14_AdvancedViewChangesTheTabsPerModelAndIsRemembered()
         Job.Run(Sub()
                     Dim frmMain = Job.Start(Models.T2DFG, True)
