@@ -300,7 +300,7 @@ Partial Public Class fclsMain
                         objItem.SubItems(6).Text = cbxPresetInfoHighCut.Items.Item(g_objConfigData.PresetFM(iBank, iPreset).bytHighCut)
                         ' The format has three sections, for positive, negative and zero. 3 shows
                         ' "+3 dB", -3 shows "-3 dB" and 0 shows "0 dB".
-                        objItem.SubItems(7).Text = tbcPresetInfoLevel.Value.ToString("+#0 dB;-#0 dB;0 dB")
+                        objItem.SubItems(7).Text = g_objConfigData.PresetFM(iBank, iPreset).intVolume.ToString("+#0 dB;-#0 dB;0 dB")
                         objItem.SubItems(8).Text = ""
                     Else
                         objItem.SubItems(2).Text = ""

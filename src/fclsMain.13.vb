@@ -505,7 +505,7 @@ Partial Public Class fclsMain
                     Else
                         lvi.SubItems(4).Text = "No"
                     End If
-                    lvi.SubItems(5).Text = tbcXMPresetInfoLevel.Value.ToString("+#0 dB;-#0 dB;0 dB")
+                    lvi.SubItems(5).Text = g_objConfigData.PresetXM(iBank, iPreset).intVolume.ToString("+#0 dB;-#0 dB;0 dB")
                     ' Storing the SID in the low bits lets the row carry its channel without
                     ' another lookup.
                     lvi.Tag = iTag + CInt(g_objConfigData.PresetXM(iBank, iPreset).bytSID)

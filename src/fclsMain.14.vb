@@ -642,7 +642,7 @@ Partial Public Class fclsMain
                                     ' bytHighCut is used as an index into the High-Cut combo's
                                     ' items, so its value must stay within that list.
                                     strMessage &= " " & CStr(Me.cbxPresetInfoHighCut.Items(CByte(g_objConfigData.PresetFM(m_intPrintBank, intPreset).bytHighCut))).PadRight(8)
-                                    strMessage &= " " & Me.tbcPresetInfoLevel.Value.ToString("+#0 dB;-#0 dB;0 dB")
+                                    strMessage &= " " & g_objConfigData.PresetFM(m_intPrintBank, intPreset).intVolume.ToString("+#0 dB;-#0 dB;0 dB")
                                 End If
                             End If
                             ev.Graphics.DrawString(strMessage, fontMain, Brushes.Black, _
