@@ -160,6 +160,11 @@ Public Class JobTests
                     Assert.Equal(700, objPreset.intFreq)
                     Assert.Equal(2, objPreset.intVolume)
                     Assert.Equal("700", frmMain.lvwPresets.Items(11).SubItems(4).Text)
+                    frmMain.lvwPresets.Items(0).Selected = True
+                    frmMain.mnuViewStart.PerformClick()
+                    frmMain.mnuViewPresetsFM.PerformClick()
+                    Assert.Equal("+2 dB", frmMain.lvwPresets.Items(11).SubItems(7).Text)
+                    frmMain.lvwPresets.Items(11).Selected = True
 
                     frmMain.btnPresetInfoErase.PerformClick()
                     Assert.Equal("", Saved("Presets").PresetFM(1, 1).strName)
@@ -316,6 +321,7 @@ Public Class JobTests
                     frmMain.mnuViewPresetsXM.PerformClick()
                     Assert.Equal(20, frmMain.lvwXMPresets.Items.Count)
                     Assert.Equal("Yes", frmMain.lvwXMPresets.Items(10).SubItems(4).Text)
+                    Assert.Equal("-2 dB", frmMain.lvwXMPresets.Items(10).SubItems(5).Text)
                     Assert.Equal(10 * 256 + 45, CInt(frmMain.lvwXMPresets.Items(10).Tag))
 
                     frmMain.lvwXMPresets.Items(10).Selected = True
