@@ -45,7 +45,9 @@ Public Class JobTests
     Public Sub J02_LoadOpensOrCreatesAConfiguration()
         Job.Run(Sub()
                     Dim frmMain = Job.Start(Models.T2DFG)
-                    frmMain.LoadFile("Brand New")
+                    Using objDialogs As New Dialogs(Function(f) ChooseFile(f, Path.Combine(g_strDirectory, "Config", "Brand New.t2gc")))
+                        frmMain.btnStartLoad.PerformClick()
+                    End Using
                     Assert.Equal("NorlaNor Tuner Configurator -- Brand New", frmMain.Text)
                     Assert.Same(frmMain.tabConfig, frmMain.tclMain.SelectedTab)
 
@@ -77,7 +79,7 @@ Public Class JobTests
                     Assert.True(Saved("Edits").ConfigFM.boolAuxEnabled)
 
                     Dim strCopy = Path.Combine(g_strDirectory, "Config", "Copy.t2gc")
-                    Using objDialogs As New Dialogs(Function(f) SaveFileAs(f, strCopy))
+                    Using objDialogs As New Dialogs(Function(f) ChooseFile(f, strCopy))
                         frmMain.mnuFileSaveAs.PerformClick()
                     End Using
                     Assert.True(Saved("Copy").ConfigFM.boolAutoOn)
@@ -88,11 +90,11 @@ Public Class JobTests
                 End Sub)
     End Sub
 
-    ''' <summary>Answers Mono's file dialog: types the name and presses its Save button.</summary>
-    Private Shared Function SaveFileAs(ByVal f As Form, ByVal strFile As String) As DialogResult
+    ''' <summary>Answers Mono's file dialog: types the name and presses its Save or Open button.</summary>
+    Private Shared Function ChooseFile(ByVal f As Form, ByVal strFile As String) As DialogResult
         Dim ctls = AllControls(f)
         ctls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = strFile
-        ctls.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Save").PerformClick()
+        ctls.OfType(Of Button)().First(Function(b) {"Save", "Open"}.Contains(b.Text.Replace("&", ""))).PerformClick()
         Return DialogResult.OK
     End Function
 

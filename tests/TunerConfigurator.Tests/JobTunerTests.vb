@@ -52,6 +52,38 @@ Public Class JobTunerTests
                 End Sub)
     End Sub
 
+    ' Single-tuner models: the send and the read each take the branch of their board kind.
+    <Theory>
+    <InlineData(Models.T2DFG, 0, "FMG")>
+    <InlineData(Models.T2DXG, 1, "XMG")>
+    <InlineData(Models.T2SIR, 3, "SIR")>
+    <InlineData(Models.T2FAM, 4, "FAM")>
+    <InlineData(Models.T2DAB, 5, "DAB")>
+    Public Sub J13_J12_SendToTunerAThenRetrieveIt(ByVal eModel As Models, ByVal intModelIndex As Integer, ByVal strKind As String)
+        Job.Run(Sub()
+                    Dim frmMain = Job.Start(eModel)
+                    Job.Board("--a", strKind)
+                    frmMain.LoadFile("Sent")
+                    frmMain.cbxConfigModel.SelectedIndex = intModelIndex
+                    frmMain.chkConfigAutoOn.Checked = True
+                    frmMain.mnuViewUpdateSystem.PerformClick()
+                    Using objDialogs As New Dialogs(Choose("A"))
+                        frmMain.btnUpdateSystem.PerformClick()
+                        Assert.Equal("Download Update to Tuner", objDialogs.Captions.Last())
+                    End Using
+
+                    frmMain.mnuViewStart.PerformClick()
+                    frmMain.LoadFile("Other")
+                    frmMain.mnuViewStart.PerformClick()
+                    Using objDialogs As New Dialogs(Choose("A"))
+                        frmMain.btnStartRetrieve.PerformClick()
+                    End Using
+                    Assert.Equal(eModel, g_objConfigData.Model)
+                    Assert.Equal("Sent", g_objConfigData.Description)
+                    Assert.True(frmMain.chkConfigAutoOn.Checked)
+                End Sub)
+    End Sub
+
     <Theory>
     <InlineData("FMG_T2", "Tuner Version Error")>
     <InlineData("none", "Error communicating with Tuner")>
