@@ -116,31 +116,23 @@ Public Class JobTunerTests
                 End Sub)
     End Sub
 
-    <Fact>
-    Public Sub J07_RetrieveSiriusAndDabChannelLists()
+    ' A Sirius list (five stations) and a DAB list (four), each with its end line.
+    <Theory>
+    <InlineData(Models.T2SIR, 3, "SIR", "sir", 6)>
+    <InlineData(Models.T2DAB, 5, "DAB", "dab", 5)>
+    Public Sub J07_RetrieveSiriusAndDabChannelLists(ByVal eModel As Models, ByVal intModelIndex As Integer, ByVal strKind As String, ByVal strExtension As String, ByVal intLines As Integer)
         Job.Run(Sub()
-                    Dim frmMain = Job.Start(Models.T2SIR)
-                    Job.Board("--a", "SIR")
-                    frmMain.LoadFile("Sirius")
-                    frmMain.cbxConfigModel.SelectedIndex = 3
+                    Dim frmMain = Job.Start(eModel)
+                    Job.Board("--a", strKind)
+                    frmMain.LoadFile("Stations")
+                    frmMain.cbxConfigModel.SelectedIndex = intModelIndex
                     frmMain.mnuViewPresetsFM.PerformClick()
                     Using objDialogs As New Dialogs()
                         frmMain.btnPresetInfoRetrieve.PerformClick()
                     End Using
-                    Assert.Equal(6, File.ReadAllLines(Path.Combine(g_strDirectory, "Config", "ChannelList.sir")).Length)
-                    Assert.Equal(6, frmMain.cbxPresetInfoStationSirius.Items.Count)
-                End Sub)
-        Job.Run(Sub()
-                    Dim frmMain = Job.Start(Models.T2DAB)
-                    Job.Board("--a", "DAB")
-                    frmMain.LoadFile("Dab")
-                    frmMain.cbxConfigModel.SelectedIndex = 5
-                    frmMain.mnuViewPresetsFM.PerformClick()
-                    Using objDialogs As New Dialogs()
-                        frmMain.btnPresetInfoRetrieve.PerformClick()
-                    End Using
-                    Assert.Equal(5, File.ReadAllLines(Path.Combine(g_strDirectory, "Config", "ChannelList.dab")).Length)
-                    Assert.Equal(5, frmMain.cbxPresetInfoStationDAB.Items.Count)
+                    Assert.Equal(intLines, File.ReadAllLines(Path.Combine(g_strDirectory, "Config", "ChannelList." & strExtension)).Length)
+                    Dim cbxStations As ComboBox = If(strKind = "SIR", frmMain.cbxPresetInfoStationSirius, frmMain.cbxPresetInfoStationDAB)
+                    Assert.Equal(intLines, cbxStations.Items.Count)
                 End Sub)
     End Sub
 

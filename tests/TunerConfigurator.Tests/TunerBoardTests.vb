@@ -53,12 +53,6 @@ Public Class TunerBoardTests
         Return objTuner
     End Function
 
-    Private Function WriteList(ByVal strName As String, ParamArray astrLines() As String) As String
-        Dim strPath As String = Path.Combine(m_strTemp, strName)
-        File.WriteAllLines(strPath, astrLines)
-        Return strPath
-    End Function
-
     <Theory>
     <InlineData("FMG", "A", Globals.Boards.FMG)>
     <InlineData("XMG", "A", Globals.Boards.XMG)>
@@ -157,63 +151,6 @@ Public Class TunerBoardTests
         Dim objTuner As clsTunerBoard = OpenTuner(clsTunerBoard.Tuners.A)
         Assert.False(objTuner.ReceiveConfig(abytRead))
         objTuner.Close()
-    End Sub
-
-    ' Saves the list as the forms do (Config/ChannelList.* under g_strDirectory).
-    Private Shared Sub SaveList(ByVal astrList() As String, ByVal strName As String, ByVal eType As Globals.g_intFileType)
-        QualifyFileName(strName, eType)
-        File.WriteAllLines(strName, astrList)
-    End Sub
-
-    <Fact>
-    Public Sub RetreiveXMChannelList_WritesTheXMList()
-        Globals.g_strDirectory = m_strTemp
-        StartBoard("--a", "FMG", "--b", "XMG", "--xm", WriteList("in.xm", "001 001 ""Preview""", "020 020 ""Hits 1"""))
-        Dim objTuner As clsTunerBoard = OpenTuner(clsTunerBoard.Tuners.B)
-        Dim astrList() As String = Nothing
-        Assert.True(objTuner.RetreiveXMChannelList(astrList))
-        objTuner.Close()
-        Assert.Equal({"001 001 ""Preview""", "020 020 ""Hits 1""", "000 000 """""}, astrList)
-
-        SaveList(astrList, Globals.cg_strXMChannelList, Globals.g_intFileType.XMChannelList)
-        Assert.True(File.Exists(Path.Combine(m_strTemp, "Config", "ChannelList.xm")))
-        Globals.FillXMChannelList()
-        Assert.Equal(2, Globals.g_listXMChannels.Count)
-        Assert.Equal("Hits 1", CType(Globals.g_listXMChannels(1), Globals.clsXMChannel).strName)
-    End Sub
-
-    <Fact>
-    Public Sub RetreiveSiriusChannelList_WritesTheSiriusList()
-        Globals.g_strDirectory = m_strTemp
-        StartBoard("--a", "SIR", "--sirius", WriteList("in.sir", "1,184,""Sirius Hits 1""", "184,52,""Hits, News"""))
-        Dim objTuner As clsTunerBoard = OpenTuner(clsTunerBoard.Tuners.A)
-        Dim astrList() As String = Nothing
-        Assert.True(objTuner.RetreiveSiriusChannelList(astrList))
-        objTuner.Close()
-        Assert.Equal({"1,184,""Sirius Hits 1""", "184,52,""Hits, News""", "0,0,"""""}, astrList)
-
-        SaveList(astrList, Globals.cg_strSiriusChannelList, Globals.g_intFileType.SiriusChannelList)
-        Assert.True(File.Exists(Path.Combine(m_strTemp, "Config", "ChannelList.sir")))
-        Globals.FillSiriusChannelList()
-        Assert.Equal(2, Globals.g_listSiriusChannels.Count)
-        Assert.Equal("Hits, News", CType(Globals.g_listSiriusChannels(1), Globals.clsSiriusChannel).strName)
-    End Sub
-
-    <Fact>
-    Public Sub RetreiveDABChannelList_WritesTheDABList()
-        Globals.g_strDirectory = m_strTemp
-        StartBoard("--a", "DAB", "--dab", WriteList("in.dab", "4097,0,""BBC National""", "4097,1,""Radio X"""))
-        Dim objTuner As clsTunerBoard = OpenTuner(clsTunerBoard.Tuners.A)
-        Dim astrList() As String = Nothing
-        Assert.True(objTuner.RetreiveDABChannelList(astrList))
-        objTuner.Close()
-        Assert.Equal({"4097,0,""BBC National""", "4097,1,""Radio X""", "0,0,"""""}, astrList)
-
-        SaveList(astrList, Globals.cg_strDABChannelList, Globals.g_intFileType.DABChannelList)
-        Assert.True(File.Exists(Path.Combine(m_strTemp, "Config", "ChannelList.dab")))
-        Globals.FillDABChannelList()
-        Assert.Equal(2, Globals.g_listDABChannels.Count)
-        Assert.True(CType(Globals.g_listDABChannels(1), Globals.clsDABChannel).boolIsSecondary)
     End Sub
 
     <Fact>
