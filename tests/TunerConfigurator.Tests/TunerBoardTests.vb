@@ -9,7 +9,7 @@ Imports TunerBoard
 ''' <summary>
 ''' Runs the program's own clsTunerBoard against the tuner board stand-in (stubs/TunerBoard),
 ''' started in-process on a free loopback port that NORLANOR_COM1 points at. Needs DISPLAY (the
-''' waits pump messages) and MONO_IOMAP=all (the channel list paths use backslashes).
+''' waits pump messages).
 ''' </summary>
 <Collection("Serial line")>
 Public Class TunerBoardTests
