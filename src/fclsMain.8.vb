@@ -607,8 +607,10 @@ Partial Public Class fclsMain
 		mnuViewTestSeparator.Visible = Globals.g_boolAtNorlaNor
 
 		' Remembers the selected page. If a removal takes that page away, a fallback page takes
-		' its place and is reselected at the end.
+		' its place and is reselected at the end. Meanwhile the Start page, never removed, is
+		' selected, so no page is removed while selected.
 		Dim objActiveTabNew As TabPage = tclMain.SelectedTab
+		tclMain.SelectedTab = tabStart
 
 		' The update tab is taken out here and added back as the very last step, so it stays the
 		' last page whatever is added in between.

@@ -390,6 +390,19 @@ Public Class JobTests
     End Sub
 
     <Fact>
+    Public Sub J14_APageRemovedWhileItHoldsTheFocusLeavesTheWindowWorking()
+        Job.Run(Sub()
+                    Dim frmMain = Job.Start(Models.T2DXG)
+                    frmMain.mnuViewPresetsXM.PerformClick()
+                    Assert.True(frmMain.lvwXMPresets.Focus())
+                    frmMain.LoadFile("Plain")
+                    Assert.Equal("Start,Config,AM/FM/WX Presets,Categories,FM Freqs,AM Freqs,Update System", Job.Tabs(frmMain))
+                    Assert.Same(frmMain.tabConfig, frmMain.tclMain.SelectedTab)
+                    frmMain.Refresh()
+                End Sub)
+    End Sub
+
+    <Fact>
     Public Sub J16_UpdateInformationOpens()
         Job.Run(Sub()
                     Dim frmMain = Job.Start(Models.T2DFG)
