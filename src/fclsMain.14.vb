@@ -610,8 +610,8 @@ Partial Public Class fclsMain
                             ' fontMain is monospaced. These are a 16-character bank name, a
                             ' 16-character preset name and a six-character frequency.
                             strMessage = g_objConfigData.strPresetBankFM(m_intPrintBank).PadRight(16)
-                            ' Bank indexes 0 to 8 print as 1 to 9, and index 9 prints as "0".
-                            strMessage &= " " & CStr((m_intPrintBank + 1) Mod 10)
+                            ' Preset indexes 0 to 8 print as 1 to 9, and index 9 prints as "0".
+                            strMessage &= " " & CStr((intPreset + 1) Mod 10)
 
                             ' A preset with no name prints only the bank name and number.
                             If g_objConfigData.PresetFM(m_intPrintBank, intPreset).strName <> "" Then
