@@ -466,6 +466,13 @@ Public Class clsConfigData
         End Get
     End Property
 
+    ''' <summary>The current file, as opened or saved; "" before either.</summary>
+    Public ReadOnly Property FileName() As String
+        Get
+            Return m_strFileName
+        End Get
+    End Property
+
     ''' <summary>The current file name without folder and extension.</summary>
     Public ReadOnly Property Description() As String
         Get

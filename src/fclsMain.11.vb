@@ -495,7 +495,7 @@ Partial Public Class fclsMain
         Dim intPresetIndex As Integer
         Dim bytPresetsPerBank As Byte
 
-        If IsDfgModel Or IsDxgModel Or IsFxgModel Then bytPresetsPerBank = 10 Else bytPresetsPerBank = 20
+        If IsDfgModel Or IsFxgModel Then bytPresetsPerBank = 10 Else bytPresetsPerBank = 20
 
         ' The bank comes from the selected preset's Tag, using the same split as the selection
         ' handler.
@@ -537,7 +537,7 @@ Partial Public Class fclsMain
         Dim intBankIndex As Integer
         Dim bytPresetsPerBank As Byte
 
-        If IsDfgModel Or IsDxgModel Or IsFxgModel Then bytPresetsPerBank = 10 Else bytPresetsPerBank = 20
+        If IsDfgModel Or IsFxgModel Then bytPresetsPerBank = 10 Else bytPresetsPerBank = 20
 
         If Not (IsNothing(lvwPresets.SelectedItems)) Then
 
@@ -584,7 +584,7 @@ Partial Public Class fclsMain
         Dim intPresetIndex As Integer
         Dim bytPresetsPerBank As Byte
 
-        If IsDfgModel Or IsDxgModel Or IsFxgModel Then bytPresetsPerBank = 10 Else bytPresetsPerBank = 20
+        If IsDfgModel Or IsFxgModel Then bytPresetsPerBank = 10 Else bytPresetsPerBank = 20
 
         If Not (IsNothing(lvwPresets.SelectedItems)) Then
             If lvwPresets.SelectedItems.Count = 0 Then Exit Sub
@@ -618,7 +618,7 @@ Partial Public Class fclsMain
         Dim intPresetIndex As Integer
         Dim bytPresetsPerBank As Byte
 
-        If IsDfgModel Or IsDxgModel Or IsFxgModel Then bytPresetsPerBank = 10 Else bytPresetsPerBank = 20
+        If IsDfgModel Or IsFxgModel Then bytPresetsPerBank = 10 Else bytPresetsPerBank = 20
 
         If IsNothing(lvwPresets.SelectedItems) OrElse
             lvwPresets.SelectedItems.Count = 0 Then Return

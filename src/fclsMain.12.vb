@@ -17,7 +17,7 @@ Partial Public Class fclsMain
         Dim intPresets As Integer
 
         ' Make sure this is an FM preset.
-        If IsDfgModel Or IsDxgModel Or IsFxgModel Then
+        If IsDfgModel Or IsFxgModel Then
             ' This is an FM preset.
             intPresets = 10
         Else

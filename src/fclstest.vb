@@ -111,7 +111,9 @@ Public Class fclsTest
         ' attached again after both tuners are done.
         clsExternalComm.SetLog(Nothing)
 
-        'Temporarily modify configuration to a safe setting.
+        'Temporarily modify configuration to a safe setting; the user's file is loaded again below.
+        Dim strFileName As String = ""
+        If IsSomething(g_objConfigData) Then strFileName = g_objConfigData.FileName
         g_objMain.LoadFile("Cincinnati, OH")
 
         Dim intTuner As clsTunerBoard.Tuners
@@ -145,6 +147,8 @@ Public Class fclsTest
                 objTunerBoard.Close()
             End If
         Next
+
+        If strFileName <> "" Then g_objMain.LoadFile(strFileName)
 
         'Add a handler to the RTB for the log messages.
         clsExternalComm.SetLog(rtbLog)

@@ -360,6 +360,14 @@ Public Class JobTests
                         Assert.Equal(2, intPages)
                     End Sub)
         Next
+        ' File > Print with no printer here: the failure is shown, not dropped.
+        Job.Run(Sub()
+                    Dim frmMain = Job.Start(Models.T2DFG, True)
+                    Using objDialogs As New Dialogs()
+                        frmMain.mnuFilePrint.PerformClick()
+                        Assert.Equal({"Error printing"}, objDialogs.Captions)
+                    End Using
+                End Sub)
     End Sub
 
     <Fact>

@@ -185,6 +185,10 @@ Public Class JobTunerTests
                     frmTest.btnUpdateTuner.PerformClick()
                     Assert.Equal("NorlaNor Tuner Configurator -- Cincinnati, OH", frmMain.Text)
                     Assert.True(File.Exists(Path.Combine(g_strDirectory, "Board", "TunerA.cfg")))
+                    ' With a configuration of the user's loaded, that one is loaded again afterwards.
+                    frmMain.LoadFile("Mine")
+                    frmTest.btnUpdateTuner.PerformClick()
+                    Assert.Equal("NorlaNor Tuner Configurator -- Mine", frmMain.Text)
                 End Sub)
     End Sub
 
