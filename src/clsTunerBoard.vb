@@ -344,7 +344,7 @@ ERR_NEXT:
             End If
 
             ' Disable DTR 
-            m_intError = SerialPortApi.SioDTR(m_intPort, SerialPortApi.SioLineCommandCode.SetLine)
+            m_intError = SerialPortApi.SioDTR(m_intPort, SerialPortApi.SioLineCommandCode.ClearLine)
             If m_intError < 0 Then
                 DoError(".Close SioDTR", m_intError, m_intStatusFlag.Bad)
             End If

@@ -374,6 +374,7 @@ Partial Public Class fclsMain
         Else
             ' Reached when Open failed or the board type is none of the known ones.
             objFrmStat.Close()
+            objTunerBoard.Close()
             MessageBox.Show( _
              "Unable to detect Tuner." & Chr(13) & _
              Chr(10) & "Please check power and " & _

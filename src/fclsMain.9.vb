@@ -333,12 +333,11 @@ Partial Public Class fclsMain
 
     'Config Module
     Private Sub cbxConfigModel_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbxConfigModel.SelectedIndexChanged
-        If Globals.g_objConfigData.Model = cbxConfigModel.SelectedIndex Then Exit Sub
-
         Dim b_model As Integer = cbxConfigModel.SelectedIndex
         ' Combo entries 0 to 2 are the model number itself, and later entries skip six numbers.
         ' Index 3 stores Model 9, and ConfigUpdate maps it back with Model minus 6.
         If b_model > 2 Then b_model += 6
+        If Globals.g_objConfigData.Model = b_model Then Exit Sub
         Globals.g_objConfigData.Model = b_model
         ' The saved value is the mapped model number, not the combo index.
         Globals.g_keyUser.SetValue("DefaultModel", CInt(Globals.g_objConfigData.Model))

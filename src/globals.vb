@@ -235,7 +235,7 @@ Public Module Globals
 
         ' Open the XM Channel List file
         Dim fs As New FileStream(strFileName, FileMode.Open, FileAccess.Read)
-        Dim sr As New StreamReader(fs, False)
+        Using sr As New StreamReader(fs, False)
 
         ' Read in each file entry and add to the list
         Dim strLine As String
@@ -255,6 +255,7 @@ Public Module Globals
             If (print_sr.bytSid = 0) Then Exit While
             g_listXMChannels.Add(print_sr)
         End While
+        End Using
     End Sub
 
     ''' <summary>
@@ -272,7 +273,7 @@ Public Module Globals
 
         ' Open the siriusl Channel List file
         Dim fs As New FileStream(strFileName, FileMode.Open, FileAccess.Read)
-        Dim sr As New StreamReader(fs, False)
+        Using sr As New StreamReader(fs, False)
 
         ' Read in each file entry and add to the list
         Dim strLine As String
@@ -298,6 +299,7 @@ Public Module Globals
             If print_sr.bytChannelNumber = 0 And print_sr.bytSID = 0 And print_sr.strName = "" Then Exit While
             If print_sr.bytChannelNumber <> 0 Then g_listSiriusChannels.Add(print_sr)
         End While
+        End Using
     End Sub
 
     ''' <summary>
@@ -315,7 +317,7 @@ Public Module Globals
 
         ' Open the DAB Channel List file
         Dim fs As New FileStream(strFileName, FileMode.Open, FileAccess.Read)
-        Dim sr As New StreamReader(fs, False)
+        Using sr As New StreamReader(fs, False)
 
         ' Read in each file entry and add to the list
         Dim strLine As String
@@ -338,6 +340,7 @@ Public Module Globals
             If (print_sr.intEnsembleID = 0) Then Exit While
             g_listDABChannels.Add(print_sr)
         End While
+        End Using
     End Sub
 
 

@@ -49,6 +49,7 @@ Public Module SerialPortApi
 
     Public Enum SioLineCommandCode As Integer
         SetLine = 0
+        ClearLine = 1
     End Enum
 
     ' Error codes (all below 0): no such port or no setting, cannot connect, not open, I/O failure.
