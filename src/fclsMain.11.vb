@@ -49,6 +49,9 @@ Partial Public Class fclsMain
         End If
 
         _isUpdating = True
+        ' The control events raised below are not user edits: SetModified and the station
+        ' handlers leave them alone.
+        m_intInUpdate += 1
 
         ' Tag holds a flat preset index across all banks. With 10 per bank, Tag 23 is bank 2,
         ' preset 3. With 20 per bank, Tag 23 is bank 1, preset 3.
@@ -387,6 +390,7 @@ Partial Public Class fclsMain
         End If
 
         ' Only reached on the normal path. An exception above leaves the guard set.
+        m_intInUpdate -= 1
         _isUpdating = False
 
     End Sub

@@ -68,6 +68,9 @@ Partial Public Class fclsMain
         Dim intBank, intPreset As Integer
         Dim objSiriusChannel As clsSiriusChannel
 
+        ' A station shown by the info update is no choice of the user's.
+        If m_intInUpdate > 0 Then Exit Sub
+
         If Not IsNothing(lvwPresets.SelectedItems) Then
             If lvwPresets.SelectedItems.Count = 0 Then Exit Sub
             intPreset = CInt(lvwPresets.SelectedItems(0).Tag) Mod 20
@@ -104,6 +107,9 @@ Partial Public Class fclsMain
     Private Sub cbxPresetInfoStationDAB_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbxPresetInfoStationDAB.SelectedIndexChanged
         Dim intBank, intPreset As Integer
         Dim objDABChannel As clsDABChannel
+
+        ' A station shown by the info update is no choice of the user's.
+        If m_intInUpdate > 0 Then Exit Sub
 
         If Not IsNothing(lvwPresets.SelectedItems) Then
             If lvwPresets.SelectedItems.Count = 0 Then Exit Sub

@@ -533,6 +533,9 @@ Partial Public Class fclsMain
         End If
 
         boolUpdateInProgress = True
+        ' The control events raised below are not user edits: SetModified and the name handler
+        ' leave them alone.
+        m_intInUpdate += 1
 
         'get current index into preset table
         Dim iPreset As Integer = (CInt(lvwXMPresets.SelectedItems.Item(0).Tag) \ 256) Mod 10
@@ -571,6 +574,7 @@ Partial Public Class fclsMain
 
         grpXMPresetInfo.Enabled = Not g_objConfigData.IsReadOnly
 
+        m_intInUpdate -= 1
         boolUpdateInProgress = False
     End Sub
 

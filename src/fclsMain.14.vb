@@ -84,6 +84,9 @@ Partial Public Class fclsMain
         Dim intBank As Integer
         Dim intPreset As Integer
 
+        ' A channel shown by the info update is no choice of the user's.
+        If m_intInUpdate > 0 Then Exit Sub
+
         If Not IsNothing(lvwXMPresets.SelectedItems) Then
             If lvwXMPresets.SelectedItems.Count = 0 Then
                 Return

@@ -162,7 +162,10 @@ Public Class JobTests
                     Assert.Equal(700, objPreset.intFreq)
                     Assert.Equal(2, objPreset.intVolume)
                     Assert.Equal("700", frmMain.lvwPresets.Items(11).SubItems(4).Text)
+                    ' Sent (the version taken up), then only another preset selected: still unmodified.
+                    g_objConfigData.UpdateSysVer()
                     frmMain.lvwPresets.Items(0).Selected = True
+                    Assert.False(Saved("Presets").SignatureFM.boolSysVerModified)
                     frmMain.mnuViewStart.PerformClick()
                     frmMain.mnuViewPresetsFM.PerformClick()
                     Assert.Equal("+2 dB", frmMain.lvwPresets.Items(11).SubItems(7).Text)
@@ -202,6 +205,12 @@ Public Class JobTests
                     Assert.Equal(clsConfigData.clsPresetX.Bands.SIRIUS, objSaved.PresetX(0, 1).bytBand)
                     Assert.Equal(7 + 9 * 65536, objSaved.PresetX(0, 1).intFreq)
                     Assert.True(objSaved.PresetX(0, 1).boolIsFavorite)
+                    ' A list without the preset's station: selecting the preset keeps its station.
+                    File.WriteAllLines(Path.Combine(g_strDirectory, "Config", "ChannelList.sir"), {"184,52,""Hits"""})
+                    frmMain.mnuViewStart.PerformClick()
+                    frmMain.mnuViewPresetsFM.PerformClick()
+                    frmMain.lvwPresets.Items(1).Selected = True
+                    Assert.Equal("Jazz", g_objConfigData.PresetX(0, 1).strName)
 
                     frmMain.mnuViewConfig.PerformClick()
                     frmMain.cbxConfigModel.SelectedIndex = 5
@@ -316,6 +325,14 @@ Public Class JobTests
                     Assert.True(objPreset.boolMono)
                     Assert.Equal(-2, objPreset.intVolume)
                     Assert.Equal("20", frmMain.lvwXMPresets.Items(10).SubItems(3).Text)
+                    ' A list without the preset's channel: selecting the preset keeps its channel.
+                    frmMain.lvwXMPresets.Items(0).Selected = True
+                    frmMain.cboXMPresetInfoName.SelectedIndex = 1
+                    File.WriteAllLines(strList, {"012 034 ""Hits"""})
+                    frmMain.mnuViewStart.PerformClick()
+                    frmMain.mnuViewPresetsXM.PerformClick()
+                    frmMain.lvwXMPresets.Items(10).Selected = True
+                    Assert.Equal("Jazz", g_objConfigData.PresetXM(1, 0).strName)
 
                     ' A named preset and no channel list: the page still fills.
                     File.Delete(strList)
