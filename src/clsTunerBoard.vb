@@ -559,6 +559,9 @@ BAIL:
             End If
         Loop While (Now <= dteAbort And k <> intLength)
 
+        ' The data phase is over, whatever its outcome: logging is on again.
+        m_boolDisableLog = False
+
         ' m_boolAbort is cleared at the start and checked only here, after the loop has ended.
         If m_boolAbort Then
             Status("Abort", m_intStatusFlag.Warning)
@@ -596,10 +599,6 @@ BAIL:
                 DoError(".ReceiveConfig SioDTR", m_intError, m_intStatusFlag.Bad)
             End If
         End If
-
-        ' Only the success path reaches this line; the failure returns above leave logging
-        ' disabled.
-        m_boolDisableLog = False
 
         Status("Configuration Receive Complete!", m_intStatusFlag.Good)
 
@@ -1324,12 +1323,12 @@ BAIL:
     End Function
 
     ''' <summary>
-    ''' Always returns True; the result of the send is kept only in m_intError.
+    ''' True when the reboot command went out; the result of the send is kept in m_intError.
     ''' </summary>
     Public Function Reboot() As Boolean
         ' Reboot the Tuner
         m_intError = Send("*T'" & chrTunerID & "'_REBOOT" & vbCr)
-        Return True
+        Return m_intError >= 0
     End Function
 
     ''' <summary>

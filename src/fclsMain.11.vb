@@ -484,10 +484,11 @@ Partial Public Class fclsMain
                     Next i
                     g_objConfigData.strPresetBankX(i) = c_frmName.txtText.Text
                 End If
+                SetModified()
             End If
         End If
+        c_frmName.Dispose()
 
-        SetModified()
         PresetFMFill(0, 0)
 
     End Sub
@@ -525,10 +526,11 @@ Partial Public Class fclsMain
                     Else
                         g_objConfigData.strPresetBankX(intBankIndex) = c_frmName.txtText.Text
                     End If
+                    SetModified()
                 End If
             End If
+            c_frmName.Dispose()
 
-            SetModified()
             PresetFMFill(intBankIndex, intPresetIndex)
 
         End If

@@ -238,6 +238,7 @@ Partial Public Class fclsMain
 
             m_boolPresetDefined = False
             PresetInfoUpdate(False)
+            PresetItemUpdate(intBank, intPreset)
 
             SetModified()
         End If
@@ -603,6 +604,12 @@ Partial Public Class fclsMain
                 ' Check if the name is blank.
                 If strText = "" Then
                     MessageBox.Show("Category name cannot be blank.", "Category Rename", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                    Exit Sub
+                End If
+
+                ' Check if another category already has the name, as Add does.
+                If strText <> g_objConfigData.strCategory(CByte(bytCategory)) AndAlso Array.IndexOf(g_objConfigData.strCategory, strText) >= 0 Then
+                    MessageBox.Show("Category name already exists.", "Category Rename", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     Exit Sub
                 End If
 

@@ -626,10 +626,10 @@ Partial Public Class fclsMain
                     End If
                 Next
                 g_objConfigData.strPresetBankXM(i) = fclsPrompt.txtText.Text
+                SetModified()
             End If
         End If
-        ' This runs even when the dialog is cancelled, and the whole list is rebuilt.
-        SetModified()
+        ' The whole list is rebuilt.
         XMPresetFill()
     End Sub
 

@@ -39,14 +39,13 @@ Partial Public Class fclsMain
             frm.lblLabel.Text = "New Bank Name:"
             frm.txtText.Text = g_objConfigData.strPresetBankXM(intBank)
             If frm.ShowDialog(Me) = DialogResult.OK Then
-                ' An empty entry keeps the old bank name. SetModified below runs even when the
-                ' dialog is cancelled.
+                ' An empty entry keeps the old bank name.
                 If Not (frm.txtText.Text = "") Then
                     g_objConfigData.strPresetBankXM(intBank) = frm.txtText.Text
+                    SetModified()
                 End If
             End If
 
-            SetModified()
             ' The list is refilled so the new bank name appears, with the same preset selected.
             XMPresetFill(intBank, intPreset)
         End If
@@ -178,6 +177,7 @@ Partial Public Class fclsMain
             g_objConfigData.PresetXM(intBank, intPreset) = New clsConfigData.clsPresetXM
             m_boolXMPresetDefined = False
             XMPresetInfoUpdate(False)
+            XMPresetItemUpdate(intBank, intPreset)
             SetModified()
         End If
     End Sub
@@ -669,6 +669,10 @@ Partial Public Class fclsMain
                 End If
 
         End Select
+        fontMain.Dispose()
+        fontHeading.Dispose()
+        fontHeadingUnderline.Dispose()
+        fontHeader.Dispose()
     End Sub
 
 #End Region
