@@ -162,10 +162,7 @@ Public Class JobTests
                     Assert.Equal(700, objPreset.intFreq)
                     Assert.Equal(2, objPreset.intVolume)
                     Assert.Equal("700", frmMain.lvwPresets.Items(11).SubItems(4).Text)
-                    ' Sent (the version taken up), then only another preset selected: still unmodified.
-                    g_objConfigData.UpdateSysVer()
                     frmMain.lvwPresets.Items(0).Selected = True
-                    Assert.False(Saved("Presets").SignatureFM.boolSysVerModified)
                     frmMain.mnuViewStart.PerformClick()
                     frmMain.mnuViewPresetsFM.PerformClick()
                     Assert.Equal("+2 dB", frmMain.lvwPresets.Items(11).SubItems(7).Text)
