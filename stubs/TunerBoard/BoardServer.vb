@@ -11,8 +11,8 @@ Imports TunerConfigurator
 
 ''' <summary>
 ''' A plain STAND-IN of the tuner board (a device): listens on a loopback TCP port (the other end
-''' of SerialPortApi's COM ports) and plays tuner A and tuner B as the wire protocol of
-''' design/comm.md §4 lays out. It does not model bit rates; it only keeps the two rules of §4.0:
+''' of SerialPortApi's COM ports) and plays tuner A and tuner B as clsTunerBoard talks to them.
+''' It does not model bit rates; it only keeps their two rules:
 ''' addressed VER is answered by low-speed kinds only, unaddressed commands by a high-speed tuner
 ''' A only. Each tuner's configuration image (exactly the blocks received) and received firmware
 ''' are files in the state folder, so what Update System sends, Retrieve reads back.

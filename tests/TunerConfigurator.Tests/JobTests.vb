@@ -1,13 +1,13 @@
 Imports System.IO
 
 ''' <summary>
-''' One test a job of the program (J1-J19), each from the program's own start, through its forms
+''' One test a job of the program, each from the program's own start, through its forms
 ''' and their handlers.
 ''' </summary>
 Public Class JobTests
 
     <Fact>
-    Public Sub J01_StartShowsTheMainWindowWithTheStoredModel()
+    Public Sub StartShowsTheMainWindowWithTheStoredModel()
         Job.Run(Sub()
                     Dim frmMain = Job.Start(Models.T2DXG, False)
                     Assert.Same(frmMain.tabStart, frmMain.tclMain.SelectedTab)
@@ -42,7 +42,7 @@ Public Class JobTests
     End Function
 
     <Fact>
-    Public Sub J02_LoadOpensOrCreatesAConfiguration()
+    Public Sub LoadOpensOrCreatesAConfiguration()
         Job.Run(Sub()
                     Dim frmMain = Job.Start(Models.T2DFG)
                     Using objDialogs As New Dialogs(Function(f) ChooseFile(f, Path.Combine(g_strDirectory, "Config", "Brand New.t2gc")))
@@ -67,7 +67,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J03_EditsAreSavedAtOnceAndSaveAsWritesANewFile()
+    Public Sub EditsAreSavedAtOnceAndSaveAsWritesANewFile()
         Job.Run(Sub()
                     Dim frmMain = Job.Start(Models.T2DFG)
                     frmMain.LoadFile("Edits")
@@ -108,7 +108,7 @@ Public Class JobTests
     End Function
 
     <Fact>
-    Public Sub J04_ConfigTabEditsLandInTheConfiguration()
+    Public Sub ConfigTabEditsLandInTheConfiguration()
         Job.Run(Sub()
                     Dim frmMain = Job.Start(Models.T2DFG, True)
                     frmMain.LoadFile("Tuned")
@@ -139,7 +139,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J05_AmFmWxPresetsAreEditedAndSaved()
+    Public Sub AmFmWxPresetsAreEditedAndSaved()
         Job.Run(Sub()
                     Dim frmMain = Job.Start(Models.T2DFG, True)
                     frmMain.LoadFile("Presets")
@@ -178,7 +178,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J06_SiriusAndDabPresetsTakeStationsFromTheChannelLists()
+    Public Sub SiriusAndDabPresetsTakeStationsFromTheChannelLists()
         Job.Run(Sub()
                     Dim frmMain = Job.Start(Models.T2SIR, True)
                     File.WriteAllLines(Path.Combine(g_strDirectory, "Config", "ChannelList.sir"), {"184,52,""Hits""", "7,9,""Jazz"""})
@@ -225,7 +225,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J08_CategoriesAreAddedRenamedSwitchedAndDeleted()
+    Public Sub CategoriesAreAddedRenamedSwitchedAndDeleted()
         Job.Run(Sub()
                     Dim frmMain = Job.Start(Models.T2DFG, True)
                     frmMain.LoadFile("Categories")
@@ -261,7 +261,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J09_FmAndAmFrequenciesAreNamedCategorisedAndCleared()
+    Public Sub FmAndAmFrequenciesAreNamedCategorisedAndCleared()
         Job.Run(Sub()
                     Dim frmMain = Job.Start(Models.T2DFG, True)
                     frmMain.LoadFile("Frequencies")
@@ -300,7 +300,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J10_XmPresetsTakeChannelsByNameAndShowWithoutAList()
+    Public Sub XmPresetsTakeChannelsByNameAndShowWithoutAList()
         Job.Run(Sub()
                     Dim frmMain = Job.Start(Models.T2DXG)
                     Dim strList = Path.Combine(g_strDirectory, "Config", "ChannelList.xm")
@@ -350,7 +350,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J15_PrintDrawsEveryPageForEveryModel()
+    Public Sub PrintDrawsEveryPageForEveryModel()
         For Each objModel As Models In ModelSupportedList
             Job.Run(Sub()
                         Dim frmMain = Job.Start(objModel, True)
@@ -385,7 +385,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J14_AdvancedViewChangesTheTabsPerModelAndIsRemembered()
+    Public Sub AdvancedViewChangesTheTabsPerModelAndIsRemembered()
         Job.Run(Sub()
                     Dim frmMain = Job.Start(Models.T2DFG, True)
                     Assert.Equal("Start,Config,AM/FM/WX Presets,FM Freqs,AM Freqs,Categories,Update System", Job.Tabs(frmMain))
@@ -412,7 +412,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J14_APageRemovedWhileItHoldsTheFocusLeavesTheWindowWorking()
+    Public Sub APageRemovedWhileItHoldsTheFocusLeavesTheWindowWorking()
         Job.Run(Sub()
                     Dim frmMain = Job.Start(Models.T2DXG)
                     frmMain.mnuViewPresetsXM.PerformClick()
@@ -425,7 +425,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J16_UpdateInformationOpens()
+    Public Sub UpdateInformationOpens()
         Job.Run(Sub()
                     Dim frmMain = Job.Start(Models.T2DFG)
                     Using objDialogs As New Dialogs()
@@ -436,7 +436,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J19_ExitEndsTheProgram()
+    Public Sub ExitEndsTheProgram()
         Job.Run(Sub()
                     Dim frmMain = Job.Start(Models.T2DFG)
                     frmMain.mnuFileExit.PerformClick()

@@ -1,7 +1,7 @@
 Imports System.IO
 
 ''' <summary>
-''' The jobs that talk to the tuners (J7, J11, J12, J13, J17, J18), each from the program's own
+''' The jobs that talk to the tuners, each from the program's own
 ''' start with the stand-in tuner board on COM1.
 ''' </summary>
 Public Class JobTunerTests
@@ -20,7 +20,7 @@ Public Class JobTunerTests
     End Function
 
     <Fact>
-    Public Sub J13_J12_SendToBothTunersThenRetrieveTheSameConfiguration()
+    Public Sub SendToBothTunersThenRetrieveTheSameConfiguration()
         Job.Run(Sub()
                     Dim frmMain = Job.Start(Models.T2DFG)
                     Job.Board("--a", "FMG", "--b", "XMG")
@@ -35,7 +35,7 @@ Public Class JobTunerTests
                     End Using
                     Assert.True(File.Exists(Path.Combine(g_strDirectory, "Board", "TunerB.cfg")))
 
-                    ' J12: a new configuration, then the tuners' one read back over it.
+                    ' A new configuration, then the tuners' one read back over it.
                     frmMain.mnuViewStart.PerformClick()
                     frmMain.LoadFile("Other")
                     File.Delete(Path.Combine(g_strDirectory, "Config", "Sent.t2gc"))
@@ -59,7 +59,7 @@ Public Class JobTunerTests
     <InlineData(Models.T2SIR, 3, "SIR")>
     <InlineData(Models.T2FAM, 4, "FAM")>
     <InlineData(Models.T2DAB, 5, "DAB")>
-    Public Sub J13_J12_SendToTunerAThenRetrieveIt(ByVal eModel As Models, ByVal intModelIndex As Integer, ByVal strKind As String)
+    Public Sub SendToTunerAThenRetrieveIt(ByVal eModel As Models, ByVal intModelIndex As Integer, ByVal strKind As String)
         Job.Run(Sub()
                     Dim frmMain = Job.Start(eModel)
                     Job.Board("--a", strKind)
@@ -87,7 +87,7 @@ Public Class JobTunerTests
     <Theory>
     <InlineData("FMG_T2", "Tuner Version Error")>
     <InlineData("none", "Error communicating with Tuner")>
-    Public Sub J12_RetrieveRefusesAT2ModeBoardAndReportsNoTuner(ByVal strKind As String, ByVal strCaption As String)
+    Public Sub RetrieveRefusesAT2ModeBoardAndReportsNoTuner(ByVal strKind As String, ByVal strCaption As String)
         Job.Run(Sub()
                     Dim frmMain = Job.Start(Models.T2DFG)
                     If strKind <> "none" Then Job.Board("--a", strKind)
@@ -102,7 +102,7 @@ Public Class JobTunerTests
     End Sub
 
     <Fact>
-    Public Sub J13_UpdateSystemRefusesABoardOfAnotherModel()
+    Public Sub UpdateSystemRefusesABoardOfAnotherModel()
         Job.Run(Sub()
                     Dim frmMain = Job.Start(Models.T2DFG)
                     Job.Board("--a", "SIR")
@@ -120,7 +120,7 @@ Public Class JobTunerTests
     <Theory>
     <InlineData(Models.T2SIR, 3, "SIR", "sir", 6)>
     <InlineData(Models.T2DAB, 5, "DAB", "dab", 5)>
-    Public Sub J07_RetrieveSiriusAndDabChannelLists(ByVal eModel As Models, ByVal intModelIndex As Integer, ByVal strKind As String, ByVal strExtension As String, ByVal intLines As Integer)
+    Public Sub RetrieveSiriusAndDabChannelLists(ByVal eModel As Models, ByVal intModelIndex As Integer, ByVal strKind As String, ByVal strExtension As String, ByVal intLines As Integer)
         Job.Run(Sub()
                     Dim frmMain = Job.Start(eModel)
                     Job.Board("--a", strKind)
@@ -137,7 +137,7 @@ Public Class JobTunerTests
     End Sub
 
     <Fact>
-    Public Sub J11_RetrieveTheXMChannelList()
+    Public Sub RetrieveTheXMChannelList()
         Job.Run(Sub()
                     Dim frmMain = Job.Start(Models.T2DXG)
                     Job.Board("--a", "FMG", "--b", "XMG")
@@ -153,7 +153,7 @@ Public Class JobTunerTests
     End Sub
 
     <Fact>
-    Public Sub J17_AboutListsTheTunersAndFirmware()
+    Public Sub AboutListsTheTunersAndFirmware()
         Job.Run(Sub()
                     Dim frmMain = Job.Start(Models.T2DFG)
                     Job.Board("--a", "FMG", "--b", "XMG", "--version", "3.05")
@@ -172,7 +172,7 @@ Public Class JobTunerTests
     End Sub
 
     <Fact>
-    Public Sub J18_TestWindowLogsRepliesAndUpdatesTheTuner()
+    Public Sub TestWindowLogsRepliesAndUpdatesTheTuner()
         Job.Run(Sub()
                     Dim frmMain = Job.Start(Models.T2DFG, args:={"/inhouse"})
                     Assert.True(frmMain.mnuViewTest.Visible)
