@@ -756,7 +756,7 @@ Partial Public Class fclsMain
         Me.tclMain.SelectedTab = Me.tabCategories
     End Sub
 
-    Private Sub mnuViewFMFreqs_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ViewFmFrequenciesMenu.Click
+    Private Sub mnuViewFMFreqs_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuViewFMFreqs.Click
         Me.tclMain.SelectedTab = Me.tabFMFreqs
     End Sub
 

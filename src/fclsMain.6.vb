@@ -23,18 +23,18 @@ Partial Public Class fclsMain
         Me.mnuFileOpen = New System.Windows.Forms.MenuItem()
         Me.mnuFileSave = New System.Windows.Forms.MenuItem()
         Me.mnuFileSaveAs = New System.Windows.Forms.MenuItem()
-        Me.MenuItem5 = New System.Windows.Forms.MenuItem()
+        Me.mnuFilePrintSeparator = New System.Windows.Forms.MenuItem()
         Me.mnuFilePrint = New System.Windows.Forms.MenuItem()
-        Me.MenuItem1 = New System.Windows.Forms.MenuItem()
+        Me.mnuFileExitSeparator = New System.Windows.Forms.MenuItem()
         Me.mnuFileExit = New System.Windows.Forms.MenuItem()
         Me.mnuView = New System.Windows.Forms.MenuItem()
         Me.mnuViewAdvanced = New System.Windows.Forms.MenuItem()
-        Me.MenuItem4 = New System.Windows.Forms.MenuItem()
+        Me.mnuViewStartSeparator = New System.Windows.Forms.MenuItem()
         Me.mnuViewStart = New System.Windows.Forms.MenuItem()
         Me.mnuViewConfig = New System.Windows.Forms.MenuItem()
         Me.mnuViewPresetsFM = New System.Windows.Forms.MenuItem()
         Me.mnuViewCategories = New System.Windows.Forms.MenuItem()
-        Me.ViewFmFrequenciesMenu = New System.Windows.Forms.MenuItem()
+        Me.mnuViewFMFreqs = New System.Windows.Forms.MenuItem()
         Me.mnuViewAMFreqs = New System.Windows.Forms.MenuItem()
         Me.mnuViewPresetsXM = New System.Windows.Forms.MenuItem()
         Me.mnuViewUpdateSystem = New System.Windows.Forms.MenuItem()
@@ -42,7 +42,7 @@ Partial Public Class fclsMain
         Me.mnuViewTest = New System.Windows.Forms.MenuItem()
         Me.mnuHelp = New System.Windows.Forms.MenuItem()
         Me.mnuHelpUpdateInformation = New System.Windows.Forms.MenuItem()
-        Me.MenuItem2 = New System.Windows.Forms.MenuItem()
+        Me.mnuHelpAboutSeparator = New System.Windows.Forms.MenuItem()
         Me.mnuHelpAbout = New System.Windows.Forms.MenuItem()
         Me.btnNext = New System.Windows.Forms.Button()
         Me.btnBack = New System.Windows.Forms.Button()
@@ -168,7 +168,7 @@ Partial Public Class fclsMain
         Me.txtFMInfoName = New System.Windows.Forms.TextBox()
         Me.lblFMInfoName = New System.Windows.Forms.Label()
         Me.lvwFM = New System.Windows.Forms.ListView()
-        Me.cikFMSpacer = New System.Windows.Forms.ColumnHeader()
+        Me.colFMSpacer = New System.Windows.Forms.ColumnHeader()
         Me.colFMFrequency = New System.Windows.Forms.ColumnHeader()
         Me.colFMName = New System.Windows.Forms.ColumnHeader()
         Me.colFMCategory1 = New System.Windows.Forms.ColumnHeader()
@@ -190,7 +190,7 @@ Partial Public Class fclsMain
         Me.txtAMInfoName = New System.Windows.Forms.TextBox()
         Me.lblAMInfoName = New System.Windows.Forms.Label()
         Me.lvwAM = New System.Windows.Forms.ListView()
-        Me.cikAMSpacer = New System.Windows.Forms.ColumnHeader()
+        Me.colAMSpacer = New System.Windows.Forms.ColumnHeader()
         Me.colAMFrequency = New System.Windows.Forms.ColumnHeader()
         Me.colAMName = New System.Windows.Forms.ColumnHeader()
         Me.colAMCategory1 = New System.Windows.Forms.ColumnHeader()
@@ -221,12 +221,12 @@ Partial Public Class fclsMain
         Me.lblXMPresetInfoName = New System.Windows.Forms.Label()
         Me.chkXMPresetInfoMono = New System.Windows.Forms.CheckBox()
         Me.lvwXMPresets = New System.Windows.Forms.ListView()
-        Me.ColumnHeader1 = New System.Windows.Forms.ColumnHeader()
-        Me.ColumnHeader2 = New System.Windows.Forms.ColumnHeader()
-        Me.ColumnHeader3 = New System.Windows.Forms.ColumnHeader()
-        Me.ColumnHeader4 = New System.Windows.Forms.ColumnHeader()
-        Me.ColumnHeader5 = New System.Windows.Forms.ColumnHeader()
-        Me.ColumnHeader6 = New System.Windows.Forms.ColumnHeader()
+        Me.colXMBank = New System.Windows.Forms.ColumnHeader()
+        Me.colXMNumber = New System.Windows.Forms.ColumnHeader()
+        Me.colXMName = New System.Windows.Forms.ColumnHeader()
+        Me.colXMChannel = New System.Windows.Forms.ColumnHeader()
+        Me.colXMMono = New System.Windows.Forms.ColumnHeader()
+        Me.colXMLevel = New System.Windows.Forms.ColumnHeader()
         Me.btnXMPresetRetrieve = New System.Windows.Forms.Button()
         Me.tabUpdateSystem = New System.Windows.Forms.TabPage()
         Me.btnUpdateSystem = New System.Windows.Forms.Button()
@@ -278,7 +278,7 @@ Partial Public Class fclsMain
         'mnuFile
         '
         Me.mnuFile.Index = 0
-        Me.mnuFile.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuFileOpen, Me.mnuFileSave, Me.mnuFileSaveAs, Me.MenuItem5, Me.mnuFilePrint, Me.MenuItem1, Me.mnuFileExit})
+        Me.mnuFile.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuFileOpen, Me.mnuFileSave, Me.mnuFileSaveAs, Me.mnuFilePrintSeparator, Me.mnuFilePrint, Me.mnuFileExitSeparator, Me.mnuFileExit})
         Me.mnuFile.Text = "&File"
         '
         'mnuFileOpen
@@ -296,20 +296,20 @@ Partial Public Class fclsMain
         Me.mnuFileSaveAs.Index = 2
         Me.mnuFileSaveAs.Text = "Save As..."
         '
-        'MenuItem5
+        'mnuFilePrintSeparator
         '
-        Me.MenuItem5.Index = 3
-        Me.MenuItem5.Text = "-"
+        Me.mnuFilePrintSeparator.Index = 3
+        Me.mnuFilePrintSeparator.Text = "-"
         '
         'mnuFilePrint
         '
         Me.mnuFilePrint.Index = 4
         Me.mnuFilePrint.Text = "&Print"
         '
-        'MenuItem1
+        'mnuFileExitSeparator
         '
-        Me.MenuItem1.Index = 5
-        Me.MenuItem1.Text = "-"
+        Me.mnuFileExitSeparator.Index = 5
+        Me.mnuFileExitSeparator.Text = "-"
         '
         'mnuFileExit
         '
@@ -319,7 +319,7 @@ Partial Public Class fclsMain
         'mnuView
         '
         Me.mnuView.Index = 1
-        Me.mnuView.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuViewAdvanced, Me.MenuItem4, Me.mnuViewStart, Me.mnuViewConfig, Me.mnuViewPresetsFM, Me.mnuViewCategories, Me.ViewFmFrequenciesMenu, Me.mnuViewAMFreqs, Me.mnuViewPresetsXM, Me.mnuViewUpdateSystem, Me.mnuViewTestSeparator, Me.mnuViewTest})
+        Me.mnuView.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuViewAdvanced, Me.mnuViewStartSeparator, Me.mnuViewStart, Me.mnuViewConfig, Me.mnuViewPresetsFM, Me.mnuViewCategories, Me.mnuViewFMFreqs, Me.mnuViewAMFreqs, Me.mnuViewPresetsXM, Me.mnuViewUpdateSystem, Me.mnuViewTestSeparator, Me.mnuViewTest})
         Me.mnuView.Text = "&View"
         '
         'mnuViewAdvanced
@@ -328,10 +328,10 @@ Partial Public Class fclsMain
         Me.mnuViewAdvanced.Index = 0
         Me.mnuViewAdvanced.Text = "Ad&vanced"
         '
-        'MenuItem4
+        'mnuViewStartSeparator
         '
-        Me.MenuItem4.Index = 1
-        Me.MenuItem4.Text = "-"
+        Me.mnuViewStartSeparator.Index = 1
+        Me.mnuViewStartSeparator.Text = "-"
         '
         'mnuViewStart
         '
@@ -353,10 +353,10 @@ Partial Public Class fclsMain
         Me.mnuViewCategories.Index = 5
         Me.mnuViewCategories.Text = "Ca&tegories"
         '
-        'ViewFmFrequenciesMenu
+        'mnuViewFMFreqs
         '
-        Me.ViewFmFrequenciesMenu.Index = 6
-        Me.ViewFmFrequenciesMenu.Text = "&FM Freqs"
+        Me.mnuViewFMFreqs.Index = 6
+        Me.mnuViewFMFreqs.Text = "&FM Freqs"
         '
         'mnuViewAMFreqs
         '
@@ -386,7 +386,7 @@ Partial Public Class fclsMain
         'mnuHelp
         '
         Me.mnuHelp.Index = 2
-        Me.mnuHelp.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuHelpUpdateInformation, Me.MenuItem2, Me.mnuHelpAbout})
+        Me.mnuHelp.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuHelpUpdateInformation, Me.mnuHelpAboutSeparator, Me.mnuHelpAbout})
         Me.mnuHelp.Text = "&Help"
         '
         'mnuHelpUpdateInformation
@@ -394,10 +394,10 @@ Partial Public Class fclsMain
         Me.mnuHelpUpdateInformation.Index = 0
         Me.mnuHelpUpdateInformation.Text = "&Update Information"
         '
-        'MenuItem2
+        'mnuHelpAboutSeparator
         '
-        Me.MenuItem2.Index = 1
-        Me.MenuItem2.Text = "-"
+        Me.mnuHelpAboutSeparator.Index = 1
+        Me.mnuHelpAboutSeparator.Text = "-"
         '
         'mnuHelpAbout
         '
@@ -1618,7 +1618,7 @@ Partial Public Class fclsMain
         '
         'lvwFM
         '
-        Me.lvwFM.Columns.AddRange(New System.Windows.Forms.ColumnHeader() {Me.cikFMSpacer, Me.colFMFrequency, Me.colFMName, Me.colFMCategory1, Me.colFMCategory2, Me.colFMCategory3, Me.colFMCategory4})
+        Me.lvwFM.Columns.AddRange(New System.Windows.Forms.ColumnHeader() {Me.colFMSpacer, Me.colFMFrequency, Me.colFMName, Me.colFMCategory1, Me.colFMCategory2, Me.colFMCategory3, Me.colFMCategory4})
         Me.lvwFM.FullRowSelect = True
         Me.lvwFM.GridLines = True
         Me.lvwFM.HeaderStyle = System.Windows.Forms.ColumnHeaderStyle.Nonclickable
@@ -1633,10 +1633,10 @@ Partial Public Class fclsMain
         Me.lvwFM.TabIndex = 0
         Me.lvwFM.View = System.Windows.Forms.View.Details
         '
-        'cikFMSpacer
+        'colFMSpacer
         '
-        Me.cikFMSpacer.Text = ""
-        Me.cikFMSpacer.Width = 0
+        Me.colFMSpacer.Text = ""
+        Me.colFMSpacer.Width = 0
         '
         'colFMFrequency
         '
@@ -1806,7 +1806,7 @@ Partial Public Class fclsMain
         '
         'lvwAM
         '
-        Me.lvwAM.Columns.AddRange(New System.Windows.Forms.ColumnHeader() {Me.cikAMSpacer, Me.colAMFrequency, Me.colAMName, Me.colAMCategory1, Me.colAMCategory2, Me.colAMCategory3, Me.colAMCategory4})
+        Me.lvwAM.Columns.AddRange(New System.Windows.Forms.ColumnHeader() {Me.colAMSpacer, Me.colAMFrequency, Me.colAMName, Me.colAMCategory1, Me.colAMCategory2, Me.colAMCategory3, Me.colAMCategory4})
         Me.lvwAM.FullRowSelect = True
         Me.lvwAM.GridLines = True
         Me.lvwAM.HeaderStyle = System.Windows.Forms.ColumnHeaderStyle.Nonclickable
@@ -1819,10 +1819,10 @@ Partial Public Class fclsMain
         Me.lvwAM.TabIndex = 0
         Me.lvwAM.View = System.Windows.Forms.View.Details
         '
-        'cikAMSpacer
+        'colAMSpacer
         '
-        Me.cikAMSpacer.Text = ""
-        Me.cikAMSpacer.Width = 0
+        Me.colAMSpacer.Text = ""
+        Me.colAMSpacer.Width = 0
         '
         'colAMFrequency
         '
@@ -2072,7 +2072,7 @@ Partial Public Class fclsMain
         '
         'lvwXMPresets
         '
-        Me.lvwXMPresets.Columns.AddRange(New System.Windows.Forms.ColumnHeader() {Me.ColumnHeader1, Me.ColumnHeader2, Me.ColumnHeader3, Me.ColumnHeader4, Me.ColumnHeader5, Me.ColumnHeader6})
+        Me.lvwXMPresets.Columns.AddRange(New System.Windows.Forms.ColumnHeader() {Me.colXMBank, Me.colXMNumber, Me.colXMName, Me.colXMChannel, Me.colXMMono, Me.colXMLevel})
         Me.lvwXMPresets.FullRowSelect = True
         Me.lvwXMPresets.GridLines = True
         Me.lvwXMPresets.HeaderStyle = System.Windows.Forms.ColumnHeaderStyle.Nonclickable
@@ -2087,36 +2087,36 @@ Partial Public Class fclsMain
         Me.lvwXMPresets.TabIndex = 1
         Me.lvwXMPresets.View = System.Windows.Forms.View.Details
         '
-        'ColumnHeader1
+        'colXMBank
         '
-        Me.ColumnHeader1.Text = "Bank"
-        Me.ColumnHeader1.Width = 109
+        Me.colXMBank.Text = "Bank"
+        Me.colXMBank.Width = 109
         '
-        'ColumnHeader2
+        'colXMNumber
         '
-        Me.ColumnHeader2.Text = "#"
-        Me.ColumnHeader2.Width = 20
+        Me.colXMNumber.Text = "#"
+        Me.colXMNumber.Width = 20
         '
-        'ColumnHeader3
+        'colXMName
         '
-        Me.ColumnHeader3.Text = "Name"
-        Me.ColumnHeader3.Width = 110
+        Me.colXMName.Text = "Name"
+        Me.colXMName.Width = 110
         '
-        'ColumnHeader4
+        'colXMChannel
         '
-        Me.ColumnHeader4.Text = "Channel"
-        Me.ColumnHeader4.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
-        Me.ColumnHeader4.Width = 64
+        Me.colXMChannel.Text = "Channel"
+        Me.colXMChannel.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
+        Me.colXMChannel.Width = 64
         '
-        'ColumnHeader5
+        'colXMMono
         '
-        Me.ColumnHeader5.Text = "Mono"
-        Me.ColumnHeader5.Width = 40
+        Me.colXMMono.Text = "Mono"
+        Me.colXMMono.Width = 40
         '
-        'ColumnHeader6
+        'colXMLevel
         '
-        Me.ColumnHeader6.Text = "Level"
-        Me.ColumnHeader6.Width = 42
+        Me.colXMLevel.Text = "Level"
+        Me.colXMLevel.Width = 42
         '
         'btnXMPresetRetrieve
         '

@@ -538,7 +538,7 @@ Partial Public Class fclsMain
 		mnuViewAMFreqs.Visible = boolAdvanced And _
 		 (IsDfgModel Or IsFxgModel)
 
-		ViewFmFrequenciesMenu.Visible = boolAdvanced And _
+		mnuViewFMFreqs.Visible = boolAdvanced And _
 		 (IsDfgModel Or IsFxgModel)
 
 		mnuViewCategories.Visible = boolAdvanced And _

@@ -103,18 +103,18 @@ Partial Public Class fclsMain
     Friend WithEvents colFMCategory2 As System.Windows.Forms.ColumnHeader
     Friend WithEvents grpConfigNorlaNorNet As System.Windows.Forms.GroupBox
     Friend WithEvents lblConfigTuningLevelAM As System.Windows.Forms.Label
-    Friend WithEvents cikAMSpacer As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colAMSpacer As System.Windows.Forms.ColumnHeader
     Friend WithEvents lvwAM As System.Windows.Forms.ListView
     Friend WithEvents lblAMInfoName As System.Windows.Forms.Label
     Friend WithEvents colAMName As System.Windows.Forms.ColumnHeader
-    Friend WithEvents MenuItem4 As System.Windows.Forms.MenuItem
-    Friend WithEvents ColumnHeader4 As System.Windows.Forms.ColumnHeader
-    Friend WithEvents ColumnHeader3 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents mnuViewStartSeparator As System.Windows.Forms.MenuItem
+    Friend WithEvents colXMChannel As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colXMName As System.Windows.Forms.ColumnHeader
     Friend WithEvents chkPresetInfoFavorite As System.Windows.Forms.CheckBox
     Friend WithEvents colFavorite As System.Windows.Forms.ColumnHeader
     Friend WithEvents btnPresetInfoRetrieve As System.Windows.Forms.Button
     Friend WithEvents cbxPresetInfoStationDAB As System.Windows.Forms.ComboBox
-    Friend WithEvents MenuItem1 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuFileExitSeparator As System.Windows.Forms.MenuItem
     Friend WithEvents cbxPresetInfoStationSirius As System.Windows.Forms.ComboBox
     Friend WithEvents lblPresetInfoStation As System.Windows.Forms.Label
     Friend WithEvents colAMCategory1 As System.Windows.Forms.ColumnHeader
@@ -124,16 +124,16 @@ Partial Public Class fclsMain
     Friend WithEvents cbxConfigAntennaX As System.Windows.Forms.ComboBox
     Friend WithEvents chkConfigDisableWX As System.Windows.Forms.CheckBox
     Friend WithEvents chkConfigDisableAM As System.Windows.Forms.CheckBox
-    Friend WithEvents ColumnHeader2 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colXMNumber As System.Windows.Forms.ColumnHeader
     Friend WithEvents chkConfigAntennaCheck As System.Windows.Forms.CheckBox
-    Friend WithEvents ColumnHeader1 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colXMBank As System.Windows.Forms.ColumnHeader
     Friend WithEvents btnXMPresetRetrieve As System.Windows.Forms.Button
     Friend WithEvents chkXMPresetInfoMono As System.Windows.Forms.CheckBox
     Friend WithEvents btnXMPresetReset As System.Windows.Forms.Button
     Friend WithEvents btnXMPresetBankAdd As System.Windows.Forms.Button
     Friend WithEvents btnXMPresetBankErase As System.Windows.Forms.Button
     Friend WithEvents btnXMPresetBankRename As System.Windows.Forms.Button
-    Friend WithEvents MenuItem2 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuHelpAboutSeparator As System.Windows.Forms.MenuItem
     Friend WithEvents btnPresetReset As System.Windows.Forms.Button
     Friend WithEvents cboXMPresetInfoName As System.Windows.Forms.ComboBox
     Friend WithEvents btnXMPresetInfoErase As System.Windows.Forms.Button
@@ -143,8 +143,8 @@ Partial Public Class fclsMain
     Friend WithEvents grpXMPresetInfoAdvanced As System.Windows.Forms.GroupBox
     Friend WithEvents lblXMPresetInfoName As System.Windows.Forms.Label
     Friend WithEvents grpXMPresetInfo As System.Windows.Forms.GroupBox
-    Friend WithEvents ColumnHeader6 As System.Windows.Forms.ColumnHeader
-    Friend WithEvents ColumnHeader5 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colXMLevel As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colXMMono As System.Windows.Forms.ColumnHeader
     Friend WithEvents lvwXMPresets As System.Windows.Forms.ListView
     Friend WithEvents mnuViewPresetsXM As System.Windows.Forms.MenuItem
     Friend WithEvents mnuViewPresetsFM As System.Windows.Forms.MenuItem
@@ -179,7 +179,7 @@ Partial Public Class fclsMain
     Friend WithEvents btnNext As System.Windows.Forms.Button
     Friend WithEvents grpConfigTuning As System.Windows.Forms.GroupBox
     Friend WithEvents colFMCategory4 As System.Windows.Forms.ColumnHeader
-    Friend WithEvents cikFMSpacer As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colFMSpacer As System.Windows.Forms.ColumnHeader
     Friend WithEvents grpFMInfo As System.Windows.Forms.GroupBox
     Friend WithEvents txtFMInfoName As System.Windows.Forms.TextBox
     Friend WithEvents chkConfigTuningDisableNoiseBlanking As System.Windows.Forms.CheckBox
@@ -188,7 +188,7 @@ Partial Public Class fclsMain
     Friend WithEvents tclMain As System.Windows.Forms.TabControl
     Friend WithEvents tabCategories As System.Windows.Forms.TabPage
     Friend WithEvents mnuFilePrint As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem5 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuFilePrintSeparator As System.Windows.Forms.MenuItem
     Friend WithEvents lblFMInfoCat2 As System.Windows.Forms.Label
     Friend WithEvents lblFMInfoCat3 As System.Windows.Forms.Label
     Friend WithEvents lblFMInfoCat4 As System.Windows.Forms.Label
@@ -197,7 +197,7 @@ Partial Public Class fclsMain
     Friend WithEvents cbxFMInfoCat2 As System.Windows.Forms.ComboBox
     Friend WithEvents cbxFMInfoCat3 As System.Windows.Forms.ComboBox
     Friend WithEvents cbxFMInfoCat4 As System.Windows.Forms.ComboBox
-    Friend WithEvents ViewFmFrequenciesMenu As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuViewFMFreqs As System.Windows.Forms.MenuItem
     Friend WithEvents colCategoryStatus As System.Windows.Forms.ColumnHeader
     Friend WithEvents mnuViewAMFreqs As System.Windows.Forms.MenuItem
     ''' <summary>

@@ -271,7 +271,7 @@ Public Class JobTests
                             frmMain.btnCategoryAdd.PerformClick()
                         End Using
                     Next
-                    frmMain.ViewFmFrequenciesMenu.PerformClick()
+                    frmMain.mnuViewFMFreqs.PerformClick()
                     ' 87.9 by 0.2: row 19 is 91.7 MHz, table slot (9170 - 8750) \ 5 = 84.
                     frmMain.lvwFM.Items(19).Selected = True
                     frmMain.txtFMInfoName.Text = "WVXU"
