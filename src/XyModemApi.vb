@@ -84,7 +84,7 @@ Public Module XyModemApi
     Public Declare Function xyStartRx Lib "XYM32.DLL" Alias "xyStartRx" ( _
         ByVal Port As SerialPortApi.SioPort, _
         ByVal FileName As String, _
-        ByVal NCRchar As xyNRGChar, _
+        ByVal NCGchar As xyNCGChar, _
         ByVal Batch As xyBatch _
     ) As xyErrorCode
 
@@ -177,7 +177,7 @@ Public Module XyModemApi
     '' LastPut: Returns the last packet put
     '' GetCount: Not applicable
     '' PutCount: Not applicable
-    '' DrverCount: Returns the count of active drivers
+    '' DriverCount: Returns the count of active drivers
     '' Version: Returns the major version number of the driver code
     '' Build: Returns the minor version number of the driver code
     '' </summary>
@@ -192,7 +192,7 @@ Public Module XyModemApi
         FileSize        '' FileSize = 4
         ''' <summary>
         ''' Members without a value are numbered by position from 0, so this is 5 and the ones below
-        ''' are 9 to 13 (Build = 13); inserting or reordering a member shifts every value after it.
+        ''' are 6 to 13 (Build = 13); inserting or reordering a member shifts every value after it.
         ''' </summary>
         NBRNaks         '' Not returned: See Device Status message
         Debug           '' Debug = 6
@@ -200,15 +200,15 @@ Public Module XyModemApi
         LastPut         '' LastPut = 8
         GetCount        '' Not returned
         PutCount        '' Not returned
-        DrverCount      '' Returns number of active drivers
+        DriverCount      '' Returns number of active drivers
         Version         '' Getversion information
         Build           '' Returns minor revision information
     End Enum
 
 #End Region
-#Region " xyNRGChar "
+#Region " xyNCGChar "
 
-    Public Enum xyNRGChar As Integer
+    Public Enum xyNCGChar As Integer
         ''' <summary>
         ''' These are ASCII codes: 21 is the NAK control character, 67 is "C" and 71 is "G".
         ''' </summary>
@@ -233,8 +233,8 @@ Public Module XyModemApi
 
     '' <summary>
     '' NAKRate: sets number of NAKs to be sent before quitting. Default = 45
-    '' OEFChar: sets OneEndoFilecharacter Default is decimal 26
-    '' StartupWiat: sets number of seconds delay in waiting for startup character Default = 60
+    '' EOFChar: sets OneEndoFilecharacter Default is decimal 26
+    '' StartupWait: sets number of seconds delay in waiting for startup character Default = 60
     '' OneSecond: gets the number of ticks in a second. Default = 18
     '' </summary>
     Public Enum xySetParameterCommand As Integer
@@ -243,8 +243,8 @@ Public Module XyModemApi
         ''' Takes 53 only because it follows NAKRate = 52; moving it changes the code the DLL
         ''' receives.
         ''' </summary>
-        OEFChar               '' OEFChar = 53
-        StartupWiat           '' StartupWiat = 54
+        EOFChar               '' EOFChar = 53
+        StartupWait           '' StartupWait = 54
         OneSecond             '' OneSecond = 55
         ''' <summary>
         ''' FilesDir is set to 58 explicitly, so 56 and 57 are left unused; the members above it
@@ -257,12 +257,12 @@ Public Module XyModemApi
 #Region " xyState "
 
     ''' <summary>
-    ''' Idle and Runnint carry explicit values, so reordering them does not change what xyDriver
+    ''' Idle and Running carry explicit values, so reordering them does not change what xyDriver
     ''' returns.
     ''' </summary>
     Public Enum xyState As Integer
         Idle = 0        '' Idle = 0
-        Runnint = 1     '' Runnint = 1
+        Running = 1     '' Running = 1
     End Enum
 
 #End Region

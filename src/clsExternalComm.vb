@@ -19,7 +19,7 @@ Public MustInherit Class clsExternalComm
         DeviceNotFound
     End Enum
 
-    Public Enum m_intStatusFlag
+    Public Enum StatusFlag
         Normal
         Good
         Warning
@@ -223,17 +223,17 @@ Public MustInherit Class clsExternalComm
     End Sub
 
     ''' <summary>Shows the message as the one row of the status ListView, coloured by flag.</summary>
-    Protected Sub Status(ByVal strMessage As String, ByVal intFlag As m_intStatusFlag)
+    Protected Sub Status(ByVal strMessage As String, ByVal intFlag As StatusFlag)
         Dim lvw As ListView = m_lvwStatus
         If lvw Is Nothing OrElse lvw.IsDisposed Then Return
         Dim objItem As New ListViewItem("")
         objItem.UseItemStyleForSubItems = True
         Select Case intFlag
-            Case m_intStatusFlag.Good
+            Case StatusFlag.Good
                 objItem.ForeColor = Color.Green
-            Case m_intStatusFlag.Warning
+            Case StatusFlag.Warning
                 objItem.ForeColor = Color.DarkOrange
-            Case m_intStatusFlag.Bad
+            Case StatusFlag.Bad
                 objItem.ForeColor = Color.Red
             Case Else
                 objItem.ForeColor = SystemColors.WindowText
@@ -245,7 +245,7 @@ Public MustInherit Class clsExternalComm
     End Sub
 
     ''' <summary>Reports an error through Status, e.g. "clsTunerBoard.Open Receive error 0".</summary>
-    Protected Sub DoError(ByVal strWhere As String, ByVal intError As Integer, ByVal intFlag As m_intStatusFlag)
+    Protected Sub DoError(ByVal strWhere As String, ByVal intError As Integer, ByVal intFlag As StatusFlag)
         Status(className & strWhere & " error " & intError, intFlag)
     End Sub
 

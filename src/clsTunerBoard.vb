@@ -57,20 +57,20 @@ Public Class clsTunerBoard
         End If
 
         ' Shows the index plus one, so index 0 prints "COM Port=1".
-        Status("Opened COM Port=" & (m_intPort + 1), m_intStatusFlag.Normal)
+        Status("Opened COM Port=" & (m_intPort + 1), StatusFlag.Normal)
         m_boolOpen = True
 
         ' Set Flow Control
         m_intError = SerialPortApi.SioFlow(m_intPort, SerialPortApi.SioFlowControl.None)
         If m_intError < 0 Then
-            DoError(".Open SioFlow", m_intError, m_intStatusFlag.Bad)
+            DoError(".Open SioFlow", m_intError, StatusFlag.Bad)
             Return OpenStatus.PortUnavailable
         End If
 
         ' Modify line parms.
         m_intError = SerialPortApi.SioParms(m_intPort, SerialPortApi.SioParity.NoParity, SerialPortApi.SioStopBits.One, SerialPortApi.SioWordLength.Eight)
         If m_intError < 0 Then
-            DoError(".Open SioParms", m_intError, m_intStatusFlag.Bad)
+            DoError(".Open SioParms", m_intError, StatusFlag.Bad)
             Return OpenStatus.PortUnavailable
         End If
 
@@ -90,14 +90,14 @@ Public Class clsTunerBoard
                 m_intError = SerialPortApi.SioBaud(m_intPort, SerialPortApi.SioBaudRate.Baud57600)
             End If
             If m_intError < 0 Then
-                DoError(".Open SioBaud", m_intError, m_intStatusFlag.Bad)
+                DoError(".Open SioBaud", m_intError, StatusFlag.Bad)
                 Return OpenStatus.PortUnavailable
             End If
 
             ' Enable DTR 
             m_intError = SerialPortApi.SioDTR(m_intPort, SerialPortApi.SioLineCommandCode.SetLine)
             If m_intError < 0 Then
-                DoError(".Open SioDTR", m_intError, m_intStatusFlag.Bad)
+                DoError(".Open SioDTR", m_intError, StatusFlag.Bad)
             End If
 
             ' Delay 10ms
@@ -107,7 +107,7 @@ Public Class clsTunerBoard
             ' Every pattern below depends on fixed positions.
             m_intError = ClearIO()
             If m_intError < 0 Then
-                DoError(".Open ClearIO", m_intError, m_intStatusFlag.Bad)
+                DoError(".Open ClearIO", m_intError, StatusFlag.Bad)
                 intRetries += 1
                 GoTo ERR_NEXT
             End If
@@ -118,7 +118,7 @@ Public Class clsTunerBoard
                 ' (1) + "'VER" (4) + CR (1).
                 m_intError = Send("*T'" & chrTunerID & "'VER" & vbCr)
                 If m_intError <> 9 Then
-                    DoError(".Open Send", m_intError, m_intStatusFlag.Bad)
+                    DoError(".Open Send", m_intError, StatusFlag.Bad)
                     intRetries += 1
                     GoTo ERR_NEXT
                 End If
@@ -128,7 +128,7 @@ Public Class clsTunerBoard
                 m_intError = Receive(abytBuffer, 33, 200)
                 ' The low-speed reply is accepted at 32 or 33 bytes within 200 ms.
                 If m_intError <> 32 And m_intError <> 33 Then
-                    DoError(".Open Receive", m_intError, m_intStatusFlag.Bad)
+                    DoError(".Open Receive", m_intError, StatusFlag.Bad)
                     intRetries += 1
                     GoTo ERR_NEXT
                 End If
@@ -136,17 +136,16 @@ Public Class clsTunerBoard
                 ' High-speed boards get the unaddressed query, 5 bytes including CR.
                 m_intError = Send("*VER" & vbCr)
                 If m_intError <> 5 Then
-                    DoError(".Open Send", m_intError, m_intStatusFlag.Bad)
+                    DoError(".Open Send", m_intError, StatusFlag.Bad)
                     intRetries += 1
                     GoTo ERR_NEXT
                 End If
 
-                ' See if there is anything there (need to receive back the Address Prompt).
-                ' #T'A'
+                ' See if there is anything there (the unaddressed version reply, with no tuner ID).
                 m_intError = Receive(abytBuffer, 28, 500)
                 ' The reply must be exactly 28 bytes within 500 ms.
                 If m_intError <> 28 Then
-                    DoError(".Open Receive", m_intError, m_intStatusFlag.Bad)
+                    DoError(".Open Receive", m_intError, StatusFlag.Bad)
                     intRetries += 1
                     GoTo ERR_NEXT
                 End If
@@ -334,11 +333,11 @@ ERR_NEXT:
     ''' </summary>
     Public Overrides Sub Close()
         If Opened Then
-            If m_BoardType <= 5 Then
+            If m_BoardType <= Globals.Boards.LAST_OLD Then
                 ' Setting Baud to 9600 causes reset
                 m_intError = SerialPortApi.SioBaud(m_intPort, SerialPortApi.SioBaudRate.Baud9600)
                 If m_intError < 0 Then
-                    DoError(".Close SioBaud", m_intError, m_intStatusFlag.Bad)
+                    DoError(".Close SioBaud", m_intError, StatusFlag.Bad)
                     Exit Sub
                 End If
             End If
@@ -346,7 +345,7 @@ ERR_NEXT:
             ' Disable DTR 
             m_intError = SerialPortApi.SioDTR(m_intPort, SerialPortApi.SioLineCommandCode.ClearLine)
             If m_intError < 0 Then
-                DoError(".Close SioDTR", m_intError, m_intStatusFlag.Bad)
+                DoError(".Close SioDTR", m_intError, StatusFlag.Bad)
             End If
 
             SerialPortApi.SioDone(m_intPort)
@@ -364,25 +363,25 @@ ERR_NEXT:
         ' bytes for low-speed types, count × 528 otherwise. It is not resized here. Low-speed
         ' boards get the command at 9600 and the data at 115200. High-speed boards stay at the
         ' rate Open found them at.
-        Status("Receiving Configuration", m_intStatusFlag.Good)
+        Status("Receiving Configuration", StatusFlag.Good)
         Dim i As Integer
-        Dim intLength As Integer
+        Dim intBlockCount As Integer
         Dim k As Integer
         Dim intCRCRx As Integer
         Dim intCRCCalc As Integer
 
-        ' Check Abort Flag
+        ' Clear Abort Flag
         m_boolAbort = False
 
         ' Initialize the Progress Bar to zero (0)
         If Globals.IsSomething(m_objProgressBar) Then m_objProgressBar.Value = 0
 
         ' Reset Port
-        If m_BoardType <= 5 Then
+        If m_BoardType <= Globals.Boards.LAST_OLD Then
             m_intError = SerialPortApi.SioBaud(m_intPort, SerialPortApi.SioBaudRate.Baud9600)
             If m_intError < 0 Then
-                DoError(".ReceiveConfig SioBaud(9600)", m_intError, m_intStatusFlag.Bad)
-                Status("Error communicating with Tuner", m_intStatusFlag.Bad)
+                DoError(".ReceiveConfig SioBaud(9600)", m_intError, StatusFlag.Bad)
+                Status("Error communicating with Tuner", StatusFlag.Bad)
                 Return False
             End If
         End If
@@ -390,7 +389,7 @@ ERR_NEXT:
         ' Set STX Line
         m_intError = SerialPortApi.SioDTR(m_intPort, SerialPortApi.SioLineCommandCode.SetLine)
         If m_intError < 0 Then
-            DoError(".ReceiveConfig SioDTR", m_intError, m_intStatusFlag.Bad)
+            DoError(".ReceiveConfig SioDTR", m_intError, StatusFlag.Bad)
         End If
 
         ' Delay 10ms for Port Switch
@@ -398,18 +397,18 @@ ERR_NEXT:
 
         m_intError = ClearIO()
         If m_intError < 0 Then
-            DoError(".ReceiveConfig ClearIO", m_intError, m_intStatusFlag.Bad)
-            Status("Error communicating with Tuner", m_intStatusFlag.Bad)
+            DoError(".ReceiveConfig ClearIO", m_intError, StatusFlag.Bad)
+            Status("Error communicating with Tuner", StatusFlag.Bad)
             Return False
         End If
 
         ' Start Transmission (TO Tuner)
-        If m_BoardType <= 5 Then
+        If m_BoardType <= Globals.Boards.LAST_OLD Then
             ' 14 bytes: "*T'" (3) + the ID (1) + "'_CONFIG1" (9) + CR (1).
             m_intError = Send("*T'" & chrTunerID & "'_CONFIG1" & vbCr)
             If m_intError <> 14 Then
-                DoError(".ReceiveConfig Send", m_intError, m_intStatusFlag.Bad)
-                Status("Error communicating with Tuner", m_intStatusFlag.Bad)
+                DoError(".ReceiveConfig Send", m_intError, StatusFlag.Bad)
+                Status("Error communicating with Tuner", StatusFlag.Bad)
                 Return False
             End If
 
@@ -420,20 +419,20 @@ ERR_NEXT:
             m_boolDisableLog = True
             m_intError = SerialPortApi.SioBaud(m_intPort, SerialPortApi.SioBaudRate.Baud115200)
             If m_intError < 0 Then
-                DoError(".ReceiveConfig SioBaud(115200)", m_intError, m_intStatusFlag.Bad)
-                Status("Error communicating with Tuner", m_intStatusFlag.Bad)
+                DoError(".ReceiveConfig SioBaud(115200)", m_intError, StatusFlag.Bad)
+                Status("Error communicating with Tuner", StatusFlag.Bad)
                 Return False
             End If
             m_intError = SerialPortApi.SioDTR(m_intPort, SerialPortApi.SioLineCommandCode.SetLine)
             If m_intError < 0 Then
-                DoError(".ReceiveConfig SioDTR", m_intError, m_intStatusFlag.Bad)
+                DoError(".ReceiveConfig SioDTR", m_intError, StatusFlag.Bad)
             End If
         Else
             ' 7 bytes including CR.
             m_intError = Send("*_CFG1" & vbCr)
             If m_intError <> 7 Then
-                DoError(".ReceiveConfig Send", m_intError, m_intStatusFlag.Bad)
-                Status("Error communicating with Tuner", m_intStatusFlag.Bad)
+                DoError(".ReceiveConfig Send", m_intError, StatusFlag.Bad)
+                Status("Error communicating with Tuner", StatusFlag.Bad)
                 Return False
             End If
             m_boolDisableLog = True
@@ -445,41 +444,41 @@ ERR_NEXT:
         ' Clear Receive Buffer
         m_intError = ClearIO()
         If m_intError < 0 Then
-            DoError(".ReceiveConfig ClearIO", m_intError, m_intStatusFlag.Bad)
-            Status("Error communicating with Tuner", m_intStatusFlag.Bad)
+            DoError(".ReceiveConfig ClearIO", m_intError, StatusFlag.Bad)
+            Status("Error communicating with Tuner", StatusFlag.Bad)
             Return False
         End If
 
-        Status("Waiting for Configuration Data", m_intStatusFlag.Warning)
+        Status("Waiting for Configuration Data", StatusFlag.Warning)
 
-        Dim abytError(1) As Byte
+        Dim abytLength(1) As Byte
         Dim abytCRCRx(1) As Byte
         ' This is 264 bytes for low-speed types; it is resized to 528 below for the rest.
         Dim abytBuffer(263) As Byte
         Dim dteAbort As DateTime
-        Dim iError As Integer
+        Dim intBadBlocks As Integer
 
-        ' Cool down time
+        ' Give up after 300 seconds
         dteAbort = Now.AddSeconds(300)
 
         ' This counts every bad block in the whole transfer and is never reset. The tenth bad
         ' block in total ends the receive, not the tenth in a row.
-        iError = 0
+        intBadBlocks = 0
         ' This part of the file sends back the number of blocks
         ' that a Tuner board wants to send back to the this machine.
 
-        If m_BoardType > 5 Then
+        If m_BoardType > Globals.Boards.LAST_OLD Then
             ReDim abytBuffer(527)
         End If
 
         ' The tuner first sends its block count, low byte first. Bytes 0x10, 0x02 mean 16 + 2 ×
         ' 256 = 528 blocks.
-        m_intError = Receive(abytError, 2, 1000)
+        m_intError = Receive(abytLength, 2, 1000)
         If m_intError <> 2 Then
             ' Returns False, the default Boolean, without a status message.
             Exit Function
         End If
-        intLength = (abytError(0) + (abytError(1) * 256))
+        intBlockCount = (abytLength(0) + (abytLength(1) * 256))
 
         ' Receive Each Data Payload
         k = 0
@@ -487,7 +486,7 @@ ERR_NEXT:
 
             Dim boolBail As Boolean = False
 
-            If m_BoardType <= 5 Then
+            If m_BoardType <= Globals.Boards.LAST_OLD Then
                 m_intError = Receive(abytBuffer, 264, 500)
                 If m_intError <> 264 Then
                     boolBail = True
@@ -505,7 +504,7 @@ ERR_NEXT:
             m_intError = Receive(abytCRCRx, 2, 100)
 
             ' Compute CRC for data received 
-            If m_BoardType <= 5 Then
+            If m_BoardType <= Globals.Boards.LAST_OLD Then
                 ' The CRC is computed even when the CRC bytes did not arrive. In that case
                 ' boolBail forces a NAK, so intCRCRx left over from the previous block is never
                 ' compared.
@@ -526,9 +525,9 @@ BAIL:
             If boolBail Or intCRCCalc <> intCRCRx Then
                 ' After a NAK (21), k is not advanced, so the next block received is stored in the
                 ' same slot.
-                iError += 1
+                intBadBlocks += 1
                 ' After 10 errors, Abort operation
-                If iError >= 10 Then Exit Do
+                If intBadBlocks >= 10 Then Exit Do
 
                 ' If a down load error occurs, send NAK
                 m_intError = Send(CByte(21))
@@ -537,7 +536,7 @@ BAIL:
                 ' Send back a positive acknowlege to the Tuner
                 m_intError = Send(CByte(6))
 
-                If m_BoardType <= 5 Then
+                If m_BoardType <= Globals.Boards.LAST_OLD Then
                     ' Stash the data away
                     For i = 0 To 263
                         ' Block k goes to offset k × 264, e.g. block 2 starts at 528.
@@ -548,59 +547,59 @@ BAIL:
                         config(k * 528 + i) = abytBuffer(i)
                     Next i
                 End If
-                If k = 0 Then Status("Receiving Configuration", m_intStatusFlag.Good)
+                If k = 0 Then Status("Receiving Configuration", StatusFlag.Good)
 
                 ' This is computed before k is advanced. The 6th of 20 blocks (k = 5) shows 25, so
                 ' the bar never reaches 100 here.
-                If Globals.IsSomething(m_objProgressBar) Then m_objProgressBar.Value = (k * 100) \ intLength
+                If Globals.IsSomething(m_objProgressBar) Then m_objProgressBar.Value = (k * 100) \ intBlockCount
 
                 ' Increment pointer to next data block
                 k += 1
             End If
-        Loop While (Now <= dteAbort And k <> intLength)
+        Loop While (Now <= dteAbort And k <> intBlockCount)
 
         ' The data phase is over, whatever its outcome: logging is on again.
         m_boolDisableLog = False
 
         ' m_boolAbort is cleared at the start and checked only here, after the loop has ended.
         If m_boolAbort Then
-            Status("Abort", m_intStatusFlag.Warning)
+            Status("Abort", StatusFlag.Warning)
             Close()
             Return False
         End If
 
         ' We had an timeout condition or did not receive all the data
-        If Now > dteAbort Or k <> intLength Then
+        If Now > dteAbort Or k <> intBlockCount Then
             ' Reached after the 300-second limit, or after ten bad blocks stopped the loop short.
-            Status("Error getting configuration from Tuner", m_intStatusFlag.Bad)
+            Status("Error getting configuration from Tuner", StatusFlag.Bad)
             Return False
         End If
 
         ' Clear Receive Buffer
         m_intError = ClearIO()
         If m_intError < 0 Then
-            DoError(".ReceiveConfig ClearIO", m_intError, m_intStatusFlag.Bad)
-            Status("Error communicating with Tuner", m_intStatusFlag.Bad)
+            DoError(".ReceiveConfig ClearIO", m_intError, StatusFlag.Bad)
+            Status("Error communicating with Tuner", StatusFlag.Bad)
             Return False
         End If
 
-        If m_BoardType <= 5 Then
+        If m_BoardType <= Globals.Boards.LAST_OLD Then
             ' Setting Baud to 9600 causes reset
             m_intError = SerialPortApi.SioBaud(m_intPort, SerialPortApi.SioBaudRate.Baud9600)
             If m_intError < 0 Then
-                DoError(".ReceiveConfig SioBaud(9600)", m_intError, m_intStatusFlag.Bad)
-                Status("Error communicating with Tuner", m_intStatusFlag.Bad)
+                DoError(".ReceiveConfig SioBaud(9600)", m_intError, StatusFlag.Bad)
+                Status("Error communicating with Tuner", StatusFlag.Bad)
                 Return False
             End If
 
-            ' Disable DTR 
+            ' Set DTR
             m_intError = SerialPortApi.SioDTR(m_intPort, SerialPortApi.SioLineCommandCode.SetLine)
             If m_intError < 0 Then
-                DoError(".ReceiveConfig SioDTR", m_intError, m_intStatusFlag.Bad)
+                DoError(".ReceiveConfig SioDTR", m_intError, StatusFlag.Bad)
             End If
         End If
 
-        Status("Configuration Receive Complete!", m_intStatusFlag.Good)
+        Status("Configuration Receive Complete!", StatusFlag.Good)
 
         Return True
     End Function
@@ -614,31 +613,31 @@ BAIL:
         ' the firmware pages from fixed offsets in the same array, and for low-speed types one
         ' header block. It returns True only when the last stage completes. The last block is read
         ' whole, so bytes past Length up to the block end must exist in config.
-        Dim boolNewFirmware As Boolean = False
+        Dim boolSendComplete As Boolean = False
         Dim boolFW As Boolean = False
         ' Low-speed types always send firmware. High-speed types send it only when their version
         ' is older than FirmwareX.intVersion.
-        If (m_BoardType <= 5) OrElse (m_intFirmwareVersion < Globals.g_objConfigData.FirmwareX.intVersion) Then boolFW = True
+        If (m_BoardType <= Globals.Boards.LAST_OLD) OrElse (m_intFirmwareVersion < Globals.g_objConfigData.FirmwareX.intVersion) Then boolFW = True
 
-        ' Check Abort Flag
+        ' Clear Abort Flag
         m_boolAbort = False
 
         ' IntitializeProgressBar
         If Globals.IsSomething(m_objProgressBar) Then m_objProgressBar.Value = 0
 
         ' Reset Port
-        If m_BoardType <= 5 Then
+        If m_BoardType <= Globals.Boards.LAST_OLD Then
             m_intError = SerialPortApi.SioBaud(m_intPort, SerialPortApi.SioBaudRate.Baud9600)
             If m_intError < 0 Then
-                DoError(".ReceiveConfig SioBaud(9600)", m_intError, m_intStatusFlag.Bad)
-                Status("Error communicating with Tuner", m_intStatusFlag.Bad)
+                DoError(".ReceiveConfig SioBaud(9600)", m_intError, StatusFlag.Bad)
+                Status("Error communicating with Tuner", StatusFlag.Bad)
                 Return False
             End If
 
             ' Set STX Line
             m_intError = SerialPortApi.SioDTR(m_intPort, SerialPortApi.SioLineCommandCode.SetLine)
             If m_intError < 0 Then
-                DoError(".SendConfig SioDTR", m_intError, m_intStatusFlag.Bad)
+                DoError(".SendConfig SioDTR", m_intError, StatusFlag.Bad)
             End If
         End If
 
@@ -646,14 +645,14 @@ BAIL:
         Globals.Delay(10)
         m_intError = ClearIO()
         If m_intError < 0 Then
-            DoError(".SendConfig ClearIO", m_intError, m_intStatusFlag.Bad)
-            Status("Error communicating with Tuner", m_intStatusFlag.Bad)
+            DoError(".SendConfig ClearIO", m_intError, StatusFlag.Bad)
+            Status("Error communicating with Tuner", StatusFlag.Bad)
             Return False
         End If
 
         ' Start Transmission (TO Tuner)
         Dim abytRx() As Byte
-        If m_BoardType <= 5 Then
+        If m_BoardType <= Globals.Boards.LAST_OLD Then
             ' Retro types use _CONFIG2 and others _CONFIG3; both are 14 bytes, as checked below.
             If m_BoardType = Globals.Boards.FMG_Retro Or m_BoardType = Globals.Boards.XMG_Retro Then
                 m_intError = Send("*T'" & chrTunerID & "'_CONFIG2" & vbCr)
@@ -661,8 +660,8 @@ BAIL:
                 m_intError = Send("*T'" & chrTunerID & "'_CONFIG3" & vbCr)
             End If
             If m_intError <> 14 Then
-                DoError(".SendConfig Send", m_intError, m_intStatusFlag.Bad)
-                Status("Error communicating with Tuner", m_intStatusFlag.Bad)
+                DoError(".SendConfig Send", m_intError, StatusFlag.Bad)
+                Status("Error communicating with Tuner", StatusFlag.Bad)
                 Return False
             End If
 
@@ -674,13 +673,13 @@ BAIL:
             ' Reset Port
             m_intError = SerialPortApi.SioBaud(m_intPort, SerialPortApi.SioBaudRate.Baud115200)
             If m_intError < 0 Then
-                DoError(".SendConfig SioBaud(115200)", m_intError, m_intStatusFlag.Bad)
-                Status("Error communicating with Tuner", m_intStatusFlag.Bad)
+                DoError(".SendConfig SioBaud(115200)", m_intError, StatusFlag.Bad)
+                Status("Error communicating with Tuner", StatusFlag.Bad)
                 Return False
             End If
             m_intError = SerialPortApi.SioDTR(m_intPort, SerialPortApi.SioLineCommandCode.SetLine)
             If m_intError < 0 Then
-                DoError(".SendConfig SioDTR", m_intError, m_intStatusFlag.Bad)
+                DoError(".SendConfig SioDTR", m_intError, StatusFlag.Bad)
             End If
             Globals.Delay(200)
         Else
@@ -692,8 +691,8 @@ BAIL:
             End If
 
             If m_intError <> 7 Then
-                DoError(".ReceiveConfig Send", m_intError, m_intStatusFlag.Bad)
-                Status("Error communicating with Tuner", m_intStatusFlag.Bad)
+                DoError(".ReceiveConfig Send", m_intError, StatusFlag.Bad)
+                Status("Error communicating with Tuner", StatusFlag.Bad)
                 Return False
             End If
 
@@ -704,8 +703,8 @@ BAIL:
             Loop Until m_intError <> 1 OrElse abytRx(0) = 6
 
             If m_intError <> 1 OrElse abytRx(0) <> 6 Then
-                DoError(".SendConfig Send NoAck", m_intError, m_intStatusFlag.Bad)
-                Status("Error communicating with Tuner", m_intStatusFlag.Bad)
+                DoError(".SendConfig Send NoAck", m_intError, StatusFlag.Bad)
+                Status("Error communicating with Tuner", StatusFlag.Bad)
                 Return False
             End If
 
@@ -715,12 +714,12 @@ BAIL:
         ' Clear Receive Buffer
         m_intError = ClearIO()
         If m_intError < 0 Then
-            DoError(".SendConfig ClearIO", m_intError, m_intStatusFlag.Bad)
-            Status("Error communicating with Tuner", m_intStatusFlag.Bad)
+            DoError(".SendConfig ClearIO", m_intError, StatusFlag.Bad)
+            Status("Error communicating with Tuner", StatusFlag.Bad)
             Return False
         End If
 
-        Status("Sending Configuration", m_intStatusFlag.Warning)
+        Status("Sending Configuration", StatusFlag.Warning)
 
         ' Dimension Variables for Send Config
         Dim abytTx(263) As Byte
@@ -731,18 +730,18 @@ BAIL:
         Dim intCRC As Integer
         Dim intNumberOfIterations As Integer
         Dim boolError As Boolean
-        Dim intError As Integer
+        Dim intFailures As Integer
 
         Dim intNumberOfFirmwareIterations As Integer
 
-        ' Cool down time
+        ' Give up after 300 seconds
         dteAbort = Now.AddSeconds(300)
 
-        intError = 0
+        intFailures = 0
 
         boolError = False
 
-        If m_BoardType <= 5 Then
+        If m_BoardType <= Globals.Boards.LAST_OLD Then
             ' Blocks are rounded up. Length 1000 gives (1000 + 263) \ 264 = 4 blocks, so config
             ' must hold at least 1056 bytes.
             intNumberOfIterations = (Length + 263) \ (264)
@@ -771,7 +770,7 @@ BAIL:
             ' Low Speed or High Speed Tuner.
 
             Dim i As Integer
-            If m_BoardType <= 5 Then
+            If m_BoardType <= Globals.Boards.LAST_OLD Then
                 ' Pack Data to be Transmitted
                 For i = 0 To 263
                     abytTx(i) = config((j * 264) + i)
@@ -784,7 +783,7 @@ BAIL:
             End If
 
             ' Compute CRC for data block
-            If m_BoardType <= 5 Then
+            If m_BoardType <= Globals.Boards.LAST_OLD Then
                 intCRC = CalcCRC(abytTx)
             Else
                 intCRC = newCalcCRC(abytTx)
@@ -797,7 +796,7 @@ BAIL:
             m_intError = Send(abytTx)
             ' And binds tighter than Or, so this reads as (low-speed And short) Or (high-speed And
             ' short).
-            If m_BoardType <= 5 And m_intError <> 264 Or m_BoardType > 5 And m_intError <> 528 Then
+            If m_BoardType <= Globals.Boards.LAST_OLD And m_intError <> 264 Or m_BoardType > Globals.Boards.LAST_OLD And m_intError <> 528 Then
                 Exit Do
             End If
 
@@ -819,15 +818,15 @@ BAIL:
             If abytRx(0) = 6 Then
 
                 ' Advance Pointer
-                j += 1 : intError = 0
+                j += 1 : intFailures = 0
 
                 ' This is entirely cosmetics, in that it lets you see
                 ' what is actually send.
                 If j = 1 Then
-                    Status("Sending Configuration Tuner-" & chrTunerID, m_intStatusFlag.Good)
+                    Status("Sending Configuration Tuner-" & chrTunerID, StatusFlag.Good)
                 End If
                 If boolError Then
-                    Status("Resuming Configuration Tuner-" & chrTunerID, m_intStatusFlag.Good)
+                    Status("Resuming Configuration Tuner-" & chrTunerID, StatusFlag.Good)
                     boolError = False
                 End If
 
@@ -847,23 +846,23 @@ BAIL:
                 ' If a error condition occurs, clear the buffer
                 m_intError = ClearIO()
                 If m_intError < 0 Then
-                    DoError(".SendConfig ClearIO", m_intError, m_intStatusFlag.Bad)
-                    Status("Error communicating with Tuner", m_intStatusFlag.Bad)
+                    DoError(".SendConfig ClearIO", m_intError, StatusFlag.Bad)
+                    Status("Error communicating with Tuner", StatusFlag.Bad)
                     Return False
                 End If
 
-                ' intError is zeroed on every ACK, so this counts failures of the same block in a
+                ' intFailures is zeroed on every ACK, so this counts failures of the same block in a
                 ' row; the tenth consecutive failure ends the loop.
-                intError += 1
+                intFailures += 1
                 boolError = True
 
-                Status("CRC Error=" & CInt(m_intError) & ", rx=" & abytRx(0) & ", iB=" & j, m_intStatusFlag.Bad)
+                Status("CRC Error=" & m_intError & ", rx=" & abytRx(0) & ", iB=" & j, StatusFlag.Bad)
 
                 ' After 10 repeated errors, Abort
-                If intError >= 10 Then Exit Do
+                If intFailures >= 10 Then Exit Do
             End If
 
-            ' If the data in abytTx was not send, exit out of this loop
+            ' Repeat until every block is acknowledged or the time limit passes
         Loop While (Now <= dteAbort And j <> intNumberOfIterations)
 
         ' This sends the firmware image if we reached it
@@ -871,25 +870,25 @@ BAIL:
         ' and the firmware segment as two subscripts.
         If j = intNumberOfIterations And boolFW = False Then
             ' With no firmware to follow, acknowledging every config block completes the send.
-            boolNewFirmware = True
+            boolSendComplete = True
         ElseIf j = intNumberOfIterations And m_boolAbort = False And boolFW = True Then
 
             ' Firmware is sent only if every config block was acknowledged and no abort is
             ' flagged.
-            Status("Sending Firmware", m_intStatusFlag.Warning)
+            Status("Sending Firmware", StatusFlag.Warning)
 
             ' Low-speed types take the pages after a 20 ms pause. High-speed types first wait for
             ' an ACK, then get the page count (low byte first), and must ACK again before the
             ' first page.
-            If m_BoardType <= 5 Then
+            If m_BoardType <= Globals.Boards.LAST_OLD Then
                 Globals.Delay(20)
             Else
                 Do
                     m_intError = Receive(abytRx, 1, 5000)
                 Loop Until m_intError <> 1 OrElse abytRx(0) = 6
                 If m_intError <> 1 OrElse abytRx(0) <> 6 Then
-                    DoError(".SendConfig Send NoAck", m_intError, m_intStatusFlag.Bad)
-                    Status("Error communicating with Tuner", m_intStatusFlag.Bad)
+                    DoError(".SendConfig Send NoAck", m_intError, StatusFlag.Bad)
+                    Status("Error communicating with Tuner", StatusFlag.Bad)
                     Return False
                 End If
                 Globals.Delay(100)
@@ -904,8 +903,8 @@ BAIL:
                     m_intError = Receive(abytRx, 1, 5000)
                 Loop Until m_intError <> 1 OrElse abytRx(0) = 6
                 If m_intError <> 1 OrElse abytRx(0) <> 6 Then
-                    DoError(".SendConfig Send NoAck", m_intError, m_intStatusFlag.Bad)
-                    Status("Error communicating with Tuner", m_intStatusFlag.Bad)
+                    DoError(".SendConfig Send NoAck", m_intError, StatusFlag.Bad)
+                    Status("Error communicating with Tuner", StatusFlag.Bad)
                     Return False
                 End If
 
@@ -919,7 +918,7 @@ BAIL:
                 Dim i As Integer
 
                 ' Pack Data to be Transmitted
-                If m_BoardType <= 5 Then
+                If m_BoardType <= Globals.Boards.LAST_OLD Then
                     For i = 0 To 263
                         ' Firmware pages are read from config starting at c_intFirmwareStart, so
                         ' the array must reach c_intFirmwareStart + pages × 264.
@@ -934,7 +933,7 @@ BAIL:
                 End If
                 ' Compute CRC for data block
 
-                If m_BoardType <= 5 Then
+                If m_BoardType <= Globals.Boards.LAST_OLD Then
                     intCRC = CalcCRC(abytTx)
                 Else
                     intCRC = newCalcCRC(abytTx)
@@ -945,7 +944,7 @@ BAIL:
 
                 ' Send Data Block, Control with ACK & NAKs
                 m_intError = Send(abytTx)
-                If m_BoardType <= 5 And m_intError <> 264 Or m_BoardType > 5 And m_intError <> 528 Then
+                If m_BoardType <= Globals.Boards.LAST_OLD And m_intError <> 264 Or m_BoardType > Globals.Boards.LAST_OLD And m_intError <> 528 Then
                     Exit Do
                 End If
 
@@ -967,15 +966,15 @@ BAIL:
                 If abytRx(0) = 6 Then
 
                     ' Advance Pointer
-                    j += 1 : intError = 0
+                    j += 1 : intFailures = 0
 
                     ' This is entirely cosmetics, in that it lets you see
                     ' what is actually send.
                     If j = 1 Then
-                        Status("Sending Firmware Tuner-" & chrTunerID, m_intStatusFlag.Good)
+                        Status("Sending Firmware Tuner-" & chrTunerID, StatusFlag.Good)
                     End If
                     If boolError Then
-                        Status("Resuming Firmware Tuner-" & chrTunerID, m_intStatusFlag.Good)
+                        Status("Resuming Firmware Tuner-" & chrTunerID, StatusFlag.Good)
                         boolError = False
                     End If
 
@@ -988,31 +987,31 @@ BAIL:
                     ' If a error condition occurs, clear the buffer
                     m_intError = ClearIO()
                     If m_intError < 0 Then
-                        DoError(".SendConfig ClearIO", m_intError, m_intStatusFlag.Bad)
-                        Status("Error communicating with Tuner", m_intStatusFlag.Bad)
+                        DoError(".SendConfig ClearIO", m_intError, StatusFlag.Bad)
+                        Status("Error communicating with Tuner", StatusFlag.Bad)
                         Return False
                     End If
 
-                    intError += 1
+                    intFailures += 1
                     boolError = True
 
 
-                    Status("CRC Error=" & CInt(m_intError) & ", rx=" & abytRx(0) & ", iB=" & j, m_intStatusFlag.Bad)
+                    Status("CRC Error=" & m_intError & ", rx=" & abytRx(0) & ", iB=" & j, StatusFlag.Bad)
 
 
                     ' After 10 repeated errors, Abort
-                    If intError >= 10 Then Exit Do
+                    If intFailures >= 10 Then Exit Do
 
                 End If
 
-                ' If the data in abytTx was not send, exit out of this loop
+                ' Repeat until every block is acknowledged or the time limit passes
             Loop While ((Now <= dteAbort) And (j <> intNumberOfFirmwareIterations))
 
             ' When the firmware image is complete, high speed tuners are done;
             ' low speed tuners still need the firmware header.
-            If j = intNumberOfFirmwareIterations And m_BoardType > 5 And m_boolAbort = False Then
+            If j = intNumberOfFirmwareIterations And m_BoardType > Globals.Boards.LAST_OLD And m_boolAbort = False Then
                 ' High-speed types have no header block, so the last firmware page ends the send.
-                boolNewFirmware = True
+                boolSendComplete = True
             ElseIf j = intNumberOfFirmwareIterations And m_boolAbort = False Then
 
                 ' insert a cool down time
@@ -1038,7 +1037,7 @@ BAIL:
 
                     ' Send Data Block, Control with ACK & NAKs
                     m_intError = Send(abytTx)
-                    If m_BoardType <= 5 And m_intError <> 264 Or m_BoardType > 5 And m_intError <> 528 Then
+                    If m_BoardType <= Globals.Boards.LAST_OLD And m_intError <> 264 Or m_BoardType > Globals.Boards.LAST_OLD And m_intError <> 528 Then
                         Exit Do
                     End If
                     ' Send CRC to the Tuner
@@ -1058,16 +1057,16 @@ BAIL:
                     If abytRx(0) = 6 Then
 
                         ' Advance Pointer
-                        j += 1 : intError = 0
+                        j += 1 : intFailures = 0
 
                         ' This is entirely cosmetics, in that it lets you see
                         ' what is actually send.
                         If j = 1 Then
-                            Status("Sending FW Header Tuner-" & chrTunerID, m_intStatusFlag.Good)
+                            Status("Sending FW Header Tuner-" & chrTunerID, StatusFlag.Good)
                         End If
 
                         If boolError Then
-                            Status("Resuming FW Header Tuner-" & chrTunerID, m_intStatusFlag.Good)
+                            Status("Resuming FW Header Tuner-" & chrTunerID, StatusFlag.Good)
                             boolError = False
                         End If
 
@@ -1079,40 +1078,40 @@ BAIL:
                         ' If a error condition occurs, clear the buffer
                         m_intError = ClearIO()
                         If m_intError < 0 Then
-                            DoError(".SendConfig ClearIO", m_intError, m_intStatusFlag.Bad)
-                            Status("Error communicating with Tuner", m_intStatusFlag.Bad)
+                            DoError(".SendConfig ClearIO", m_intError, StatusFlag.Bad)
+                            Status("Error communicating with Tuner", StatusFlag.Bad)
                             Return False
                         End If
 
-                        intError += 1
+                        intFailures += 1
                         boolError = True
 
-                        Status("CRC Error=" & CInt(m_intError) & ", rx=" & abytRx(0) & ", iB=" & j, m_intStatusFlag.Bad)
+                        Status("CRC Error=" & m_intError & ", rx=" & abytRx(0) & ", iB=" & j, StatusFlag.Bad)
 
                         ' After 10 repeated errors, Abort
-                        If intError >= 10 Then Exit Do
+                        If intFailures >= 10 Then Exit Do
 
                     End If
 
-                    ' If the data in abytTx was not send, exit out of this loop
+                    ' Repeat until every block is acknowledged or the time limit passes
                 Loop While (Now <= dteAbort) And (j <> 1)
 
                 ' For low-speed types, success requires the ACK for the header block.
-                If j = 1 Then boolNewFirmware = True
+                If j = 1 Then boolSendComplete = True
             End If
 
         End If
 
-        ' We had an timeout condition or did not send all the data
+        ' Abort requested
         If m_boolAbort Then
-            Status("Abort", m_intStatusFlag.Warning)
+            Status("Abort", StatusFlag.Warning)
             Close()
             Return False
         End If
-        ' boolNewFirmware is set only when the last stage finished. A stop in any stage, or
+        ' boolSendComplete is set only when the last stage finished. A stop in any stage, or
         ' passing the 300-second limit, lands here.
-        If Now > dteAbort Or Not boolNewFirmware Then
-            Status("Error Sending configuration to Tuner", m_intStatusFlag.Bad)
+        If Now > dteAbort Or Not boolSendComplete Then
+            Status("Error Sending configuration to Tuner", StatusFlag.Bad)
             Return False
         End If
 
@@ -1120,30 +1119,30 @@ BAIL:
         ' Clear Receive Buffer
         m_intError = ClearIO()
         If m_intError < 0 Then
-            DoError(".SendConfig ClearIO", m_intError, m_intStatusFlag.Bad)
-            Status("Error communicating with Tuner", m_intStatusFlag.Bad)
+            DoError(".SendConfig ClearIO", m_intError, StatusFlag.Bad)
+            Status("Error communicating with Tuner", StatusFlag.Bad)
             Return False
         End If
 
-        If m_BoardType <= 5 Then
+        If m_BoardType <= Globals.Boards.LAST_OLD Then
             ' Setting Baud to 9600 causes reset
             m_intError = SerialPortApi.SioBaud(m_intPort, SerialPortApi.SioBaudRate.Baud9600)
             If m_intError < 0 Then
-                DoError(".SendConfig SioBaud(9600)", m_intError, m_intStatusFlag.Bad)
-                Status("Error communicating with Tuner", m_intStatusFlag.Bad)
+                DoError(".SendConfig SioBaud(9600)", m_intError, StatusFlag.Bad)
+                Status("Error communicating with Tuner", StatusFlag.Bad)
                 Return False
             End If
 
-            ' Disable DTR 
+            ' Set DTR
             m_intError = SerialPortApi.SioDTR(m_intPort, SerialPortApi.SioLineCommandCode.SetLine)
             If m_intError < 0 Then
-                DoError(".SendConfig SioDTR", m_intError, m_intStatusFlag.Bad)
+                DoError(".SendConfig SioDTR", m_intError, StatusFlag.Bad)
             End If
         End If
 
         m_boolDisableLog = False
 
-        Status("Configuration Send Complete!", m_intStatusFlag.Good)
+        Status("Configuration Send Complete!", StatusFlag.Good)
 
         Return True
     End Function
@@ -1153,7 +1152,7 @@ BAIL:
     ''' with "000", a receive error, or 256 entries. Returns False with a one-element list when no
     ''' line matched.
     ''' </summary>
-    Public Function RetreiveXMChannelList(ByRef list() As String) As Boolean
+    Public Function RetrieveXMChannelList(ByRef list() As String) As Boolean
         Dim intIndex As Integer
 
         ' Force update of channel list
@@ -1166,19 +1165,19 @@ BAIL:
         ' Start Transmission (TO Tuner)
         m_intError = Send("*T'" & chrTunerID & "'_CHNSCN" & vbCr)
 
-        Dim strCmd As String
+        Dim strLine As String
         Do While (intIndex < 256)
-            m_intError = Receive(strCmd, ControlChars.Cr, 1000)
+            m_intError = Receive(strLine, ControlChars.Cr, 1000)
             If m_intError < 0 Then
                 Exit Do
             End If
 
             ' Lines need more than 21 characters with _CHNSCN at index 5. The entry is the text
             ' from index 12 minus its last character, so a 25-character line yields 12 characters.
-            If strCmd.Length > 21 Then
-                If strCmd.Substring(5, 7) = "_CHNSCN" Then
-                    list(intIndex) = strCmd.Substring(12, strCmd.Length - 13)
-                    Status(list(intIndex), m_intStatusFlag.Normal)
+            If strLine.Length > 21 Then
+                If strLine.Substring(5, 7) = "_CHNSCN" Then
+                    list(intIndex) = strLine.Substring(12, strLine.Length - 13)
+                    Status(list(intIndex), StatusFlag.Normal)
                     intIndex += 1
                     ' The terminating entry is kept in the list.
                     If (list(intIndex - 1).StartsWith("000") = True) Then
@@ -1201,7 +1200,7 @@ BAIL:
     ''' Probes tuners A then B (not AB) with BANDS and keeps the first whose reply lists "SR".
     ''' chrTunerID stays set to that tuner after return, even if the list read later fails.
     ''' </summary>
-    Public Function RetreiveSiriusChannelList(ByRef list() As String) As Boolean
+    Public Function RetrieveSiriusChannelList(ByRef list() As String) As Boolean
         Dim intIndex As Integer
         Dim boolFound As Boolean
 
@@ -1209,14 +1208,14 @@ BAIL:
         intIndex = 0
         boolFound = False
 
-        Dim strCmd As String
+        Dim strLine As String
         For Tuner As Tuners = Tuners.A To Tuners.B
             chrTunerID = Chr(Asc("A") + (Tuner - Tuners.A))
             ClearIO()
 
             m_intError = Send("*T'" & chrTunerID & "'BANDS" & vbCr)
-            m_intError = Receive(strCmd, ControlChars.Cr, 1000)
-            If strCmd.IndexOf("""SR""") <> -1 Then
+            m_intError = Receive(strLine, ControlChars.Cr, 1000)
+            If strLine.IndexOf("""SR""") <> -1 Then
                 boolFound = True
                 Exit For
             End If
@@ -1231,17 +1230,17 @@ BAIL:
 
         m_intError = Send("*T'" & chrTunerID & "'_LISTSR" & vbCr)
         While (intIndex < 256)
-            m_intError = Receive(strCmd, ControlChars.Lf, 1000)
+            m_intError = Receive(strLine, ControlChars.Lf, 1000)
             If m_intError < 0 Then
                 Exit While
             End If
-            strCmd = strCmd.Trim
+            strLine = strLine.Trim
 
             ' Lines are trimmed first, then need at least 16 characters with _LISTSR at index 5.
             ' The entry is everything from index 12.
-            If strCmd.Length >= 16 AndAlso strCmd.Substring(5, 7) = "_LISTSR" Then
-                list(intIndex) = strCmd.Substring(12, strCmd.Length - 12)
-                Status(list(intIndex), m_intStatusFlag.Normal)
+            If strLine.Length >= 16 AndAlso strLine.Substring(5, 7) = "_LISTSR" Then
+                list(intIndex) = strLine.Substring(12, strLine.Length - 12)
+                Status(list(intIndex), StatusFlag.Normal)
                 intIndex += 1
                 ' The 0,0,"" entry ends the list and is kept.
                 If list(intIndex - 1) = "0,0,""""" Then
@@ -1264,7 +1263,7 @@ BAIL:
     ''' Probes like the Sirius list, looking for "DAB" in the BANDS reply. chrTunerID stays on the
     ''' tuner found.
     ''' </summary>
-    Public Function RetreiveDABChannelList(ByRef list() As String) As Boolean
+    Public Function RetrieveDABChannelList(ByRef list() As String) As Boolean
         Dim intIndex As Integer
         Dim boolFound As Boolean
 
@@ -1272,14 +1271,14 @@ BAIL:
         intIndex = 0
         boolFound = False
 
-        Dim strCmd As String
+        Dim strLine As String
         For Tuner As Tuners = Tuners.A To Tuners.B
             chrTunerID = Chr(Asc("A") + (Tuner - Tuners.A))
             ClearIO()
 
             m_intError = Send("*T'" & chrTunerID & "'BANDS" & vbCr)
-            m_intError = Receive(strCmd, ControlChars.Cr, 1000)
-            If strCmd.IndexOf("""DAB""") <> -1 Then
+            m_intError = Receive(strLine, ControlChars.Cr, 1000)
+            If strLine.IndexOf("""DAB""") <> -1 Then
                 boolFound = True
                 Exit For
             End If
@@ -1294,16 +1293,16 @@ BAIL:
 
         m_intError = Send("*T'" & chrTunerID & "'_LISTDAB" & vbCr)
         While (intIndex < 256)
-            m_intError = Receive(strCmd, ControlChars.Lf, 1000)
+            m_intError = Receive(strLine, ControlChars.Lf, 1000)
             If m_intError < 0 Then
                 Exit While
             End If
-            strCmd = strCmd.Trim
+            strLine = strLine.Trim
 
             ' _LISTDAB is eight characters long, so the entry starts at index 13.
-            If strCmd.Length >= 17 AndAlso strCmd.Substring(5, 8) = "_LISTDAB" Then
-                list(intIndex) = strCmd.Substring(13, strCmd.Length - 13)
-                Status(list(intIndex), m_intStatusFlag.Normal)
+            If strLine.Length >= 17 AndAlso strLine.Substring(5, 8) = "_LISTDAB" Then
+                list(intIndex) = strLine.Substring(13, strLine.Length - 13)
+                Status(list(intIndex), StatusFlag.Normal)
                 intIndex += 1
                 ' The first entry beginning with 0 ends the read and is kept.
                 If list(intIndex - 1).StartsWith("0") Then
@@ -1337,6 +1336,6 @@ BAIL:
     ''' </summary>
     Public Sub New(Optional ByVal Tuner As Tuners = Tuners.A)
         MyBase.new()
-        chrTunerID = CChar(Chr(Asc("A") + (Tuner - Tuners.A)))
+        chrTunerID = Chr(Asc("A") + (Tuner - Tuners.A))
     End Sub
 End Class

@@ -285,7 +285,7 @@ Partial Public Class fclsMain
                 ReDim strChannels(0)
 
                 ' retreive the list.
-                If tbdTuner.RetreiveSiriusChannelList(strChannels) Then
+                If tbdTuner.RetrieveSiriusChannelList(strChannels) Then
                     ' The file transfer was successful.
                     strFileName = cg_strSiriusChannelList
                     QualifyFileName(strFileName, g_intFileType.SiriusChannelList)
@@ -345,7 +345,7 @@ Partial Public Class fclsMain
                 ReDim strChannels(0)
 
                 ' retreive the list.
-                If tbdTuner.RetreiveDABChannelList(strChannels) Then
+                If tbdTuner.RetrieveDABChannelList(strChannels) Then
                     ' The file transfer was successful.
                     strFileName = cg_strDABChannelList
                     QualifyFileName(strFileName, g_intFileType.DABChannelList)

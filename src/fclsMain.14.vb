@@ -258,7 +258,7 @@ Partial Public Class fclsMain
 
         ReDim results(0)
 
-        If frm.RetreiveXMChannelList(results) Then
+        If frm.RetrieveXMChannelList(results) Then
 
             strMesg = Globals.cg_strXMChannelList
             QualifyFileName(strMesg, g_intFileType.XMChannelList)

@@ -91,7 +91,7 @@ Public Class fclsSplash
             objTunerBoardB = New clsTunerBoard(clsTunerBoard.Tuners.B)
             ' Tuner B is probed only when tuner A did not open or reported a board type of 5 or
             ' less.
-            If (Not objTunerBoard.Opened) OrElse (objTunerBoard.BoardType <= 5) Then
+            If (Not objTunerBoard.Opened) OrElse (objTunerBoard.BoardType <= Boards.LAST_OLD) Then
                 If objTunerBoardB.Open Then
                     ' Adds the header only when tuner A produced none, so it appears once.
                     If lblHardware.Text = "" Then

@@ -339,7 +339,7 @@ Public Class BoardServer
             Return abytData
         End Function
 
-        ''' <summary>The next command: the text from its last '*' up to CR; Nothing at the end.</summary>
+        ''' <summary>The next command: the text from its last '*' up to CR; throws IOException when the host has gone.</summary>
         Public Function ReadCommand() As String
             Do
                 Dim sb As New StringBuilder
