@@ -174,14 +174,14 @@ Partial Public Class fclsMain
             ' Only DFG and FXG presets fill column 5 (mono). The other layout writes an empty
             ' string there, so the column is hidden with width 0.
             lvwPresets.Columns(5).Width = 40
-            For intBank = 0 To 9
+            For intBank = 0 To cg_intPresetBanks - 1
                 If g_objConfigData.strPresetBankFM(intBank) <> "" Then
-                    For intPreset = 0 To 9
+                    For intPreset = 0 To cg_intPresetsPerBank - 1
                         With lvwPresets.Items.Add("")
                             ' Tag is bank * 10 + preset, so bank 3 preset 7 gets 37.
                             ' PresetItemUpdate finds its row only by this number, so it must stay
                             ' unique.
-                            .Tag = intBank * 10 + intPreset
+                            .Tag = intBank * cg_intPresetsPerBank + intPreset
                             ' SubItems(0) is the item text itself, so these eight give indices 1
                             ' to 8.
                             .SubItems.Add("")
@@ -207,13 +207,13 @@ Partial Public Class fclsMain
             Next intBank
         Else
             lvwPresets.Columns(5).Width = 0
-            For intBank = 0 To 4
+            For intBank = 0 To cg_intPresetBanksX - 1
                 If g_objConfigData.strPresetBankX(intBank) <> "" Then
-                    For intPreset = 0 To 19
+                    For intPreset = 0 To cg_intPresetsPerBankX - 1
                         With lvwPresets.Items.Add("")
                             ' Twenty presets per bank here, so bank 2 preset 5 gets Tag 45. This
                             ' must match the formula in PresetItemUpdate.
-                            .Tag = intBank * 20 + intPreset
+                            .Tag = intBank * cg_intPresetsPerBankX + intPreset
                             .SubItems.Add("")
                             .SubItems.Add("")
                             .SubItems.Add("")
@@ -263,7 +263,7 @@ Partial Public Class fclsMain
     Private Sub PresetItemUpdate(ByVal iBank As Integer, ByVal iPreset As Integer)
         Dim intTag As Integer
         If IsDfgModel Or IsFxgModel Then
-            intTag = iBank * 10 + iPreset
+            intTag = iBank * cg_intPresetsPerBank + iPreset
             For Each objItem As ListViewItem In lvwPresets.Items
                 If CInt(objItem.Tag) = intTag Then
                     objItem.SubItems(0).Text = g_objConfigData.strPresetBankFM(iBank)
@@ -317,7 +317,7 @@ Partial Public Class fclsMain
                 End If
             Next
         Else
-            intTag = iBank * 20 + iPreset
+            intTag = iBank * cg_intPresetsPerBankX + iPreset
             For Each objItem As ListViewItem In lvwPresets.Items
                 If CInt(objItem.Tag) = intTag Then
                     objItem.SubItems(0).Text = g_objConfigData.strPresetBankX(iBank)

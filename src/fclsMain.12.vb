@@ -253,7 +253,7 @@ Partial Public Class fclsMain
 
         If IsSiriusModel Then
             ' A SIRIUS tuner is selected, process the SIRIUS Channel list.
-            If (MessageBox.Show("Make sure NV-T2SIR tuner is turned ON and Tuned to SIRIUS!" & Chr(13) & "It can take up to 5 minutes after turning on the tuner before all SIRIUS labels have been loaded from the satellite." & _
+            If (MessageBox.Show("Make sure NV-T2SIR tuner is turned ON and Tuned to SIRIUS!" & vbCr & "It can take up to 5 minutes after turning on the tuner before all SIRIUS labels have been loaded from the satellite." & _
                 "  If the channel list has blanks, wait a few minutes and retrieve the list again.", "Retrieve SIRIUS Channel List", MessageBoxButtons.OKCancel, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.Cancel) Then
                 Exit Sub
             Else
@@ -314,7 +314,7 @@ Partial Public Class fclsMain
             End If
         ElseIf IsDabModel Then
             ' A DAB tuner is selected, process the DAB Channel list.
-            If (MessageBox.Show("Make sure NV-T2DAB tuner is turned ON and Tuned to DAB!" & Chr(13) & _
+            If (MessageBox.Show("Make sure NV-T2DAB tuner is turned ON and Tuned to DAB!" & vbCr & _
                 "If the channel list is incomplete, Perform a DAB Full Scan and retrieve the list again.", "Retrieve DAB Channel List", MessageBoxButtons.OKCancel, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.Cancel) Then
                 Exit Sub
             Else

@@ -719,7 +719,7 @@ Partial Public Class fclsMain
             m_intPrintBank = 0
             pd.Print()
         Catch exc As Exception
-            MessageBox.Show("Unable to print." & Chr(13) & Chr(10) & exc.Message, "Error printing", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            MessageBox.Show("Unable to print." & vbCrLf & exc.Message, "Error printing", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Try
     End Sub
 

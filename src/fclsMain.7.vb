@@ -183,17 +183,14 @@ Partial Public Class fclsMain
 
     Public Sub LoadFile(Optional ByVal strFileName As String = Nothing)
 
-        Dim blnNewFile As Boolean
-
         If (IsNothing(strFileName)) Then
 
             ' "*" is qualified only to derive the default configuration directory for the dialog.
             strFileName = "*"
             QualifyFileName(strFileName, g_intFileType.Config)
 
-            Dim strInitialDirectory As String = Path.GetDirectoryName( _
+            dlgOpenFileConfig.InitialDirectory = Path.GetDirectoryName( _
                 strFileName)
-            dlgOpenFileConfig.InitialDirectory = strInitialDirectory
 
             If (dlgOpenFileConfig.ShowDialog(Me) _
                 = System.Windows.Forms.DialogResult.Cancel) Then
@@ -202,7 +199,6 @@ Partial Public Class fclsMain
             strFileName = dlgOpenFileConfig.FileName
         End If
         QualifyFileName(strFileName, g_intFileType.Config)
-        blnNewFile = Not System.IO.File.Exists(strFileName)
 
         ' The previous configuration is replaced before Open. On failure it is cleared rather than
         ' left half-loaded.

@@ -60,8 +60,8 @@ Partial Public Class fclsMain
 			objFrmStat.Close()
 			objTunerBoard.Close()
 			MessageBox.Show( _
-			 "A NV-T2xx tuner has been detected." & Chr(13) & Chr(10) & _
-			 Chr(13) & Chr(10) & _
+			 "A NV-T2xx tuner has been detected." & vbCrLf & _
+			 vbCrLf & _
 			 "Please exit the Tuner Configurator " & _
 			 "and run the T2 Configurator.", _
 			 "Tuner Version Error", MessageBoxButtons.OK, _
@@ -78,12 +78,12 @@ Partial Public Class fclsMain
 			MessageBox.Show( _
 			 "A NV-T2xxG tuner which is configured to run " & _
 			 "in NV-T2xx compatibility mode " & _
-			 "has been detected." & Chr(13) & Chr(10) & _
-			 Chr(13) & Chr(10) & _
+			 "has been detected." & vbCrLf & _
+			 vbCrLf & _
 			 "If the tuner is to be used with a NV-I8D Concerto, " & _
 			 "please run the T2 Configurator software instead of " & _
-			 "the T2G Configurator software." & Chr(13) & Chr(10) & _
-			 Chr(13) & Chr(10) & _
+			 "the T2G Configurator software." & vbCrLf & _
+			 vbCrLf & _
 			 "If you wish to convert the tuner to T2G operations " & _
 			 "for use with a NV-I8G Grand Concerto " & _
 			 "or for stand-alone operation, " & _
@@ -161,8 +161,8 @@ Partial Public Class fclsMain
 
             If boolReturn = False Then
                 MessageBox.Show( _
-                 "Unable to retreive configruation from Tuner." & Chr(13) & _
-                 Chr(10) & "Please check power and " & _
+                 "Unable to retreive configruation from Tuner." & vbCr & _
+                 vbLf & "Please check power and " & _
                  "cable connections.", _
                  "Error communicating with Tuner", _
                  MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -177,7 +177,7 @@ Partial Public Class fclsMain
             If objChooseTuner.rdoBoth.Checked Then
                 MessageBox.Show( _
                  "Please only select 'both' if using a NV-T2FXG" & _
-                 Chr(13) & Chr(10) & "Tuner A must be AM/FM/WX", _
+                 vbCrLf & "Tuner A must be AM/FM/WX", _
                  "NV-T2FXG Not Detected", MessageBoxButtons.OK, _
                  MessageBoxIcon.Warning)
                 objFrmStat.Close()
@@ -243,8 +243,8 @@ Partial Public Class fclsMain
 
             If boolReturn = False Then
                 MessageBox.Show( _
-                 "Unable to retreive configruation from Tuner." & Chr(13) & _
-                 Chr(10) & "Please check power and " & _
+                 "Unable to retreive configruation from Tuner." & vbCr & _
+                 vbLf & "Please check power and " & _
                  "cable connections.", _
                  "Error communicating with Tuner", _
                  MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -361,8 +361,8 @@ Partial Public Class fclsMain
 
             If boolReturn = False Then
                 MessageBox.Show( _
-                 "Unable to retreive configruation from Tuner." & Chr(13) & _
-                 Chr(10) & "Please check power and " & _
+                 "Unable to retreive configruation from Tuner." & vbCr & _
+                 vbLf & "Please check power and " & _
                  "cable connections.", _
                  "Error communicating with Tuner", _
                  MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -376,8 +376,8 @@ Partial Public Class fclsMain
             objFrmStat.Close()
             objTunerBoard.Close()
             MessageBox.Show( _
-             "Unable to detect Tuner." & Chr(13) & _
-             Chr(10) & "Please check power and " & _
+             "Unable to detect Tuner." & vbCr & _
+             vbLf & "Please check power and " & _
              "cable connections.", _
              "Error communicating with Tuner", _
              MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -398,8 +398,8 @@ Partial Public Class fclsMain
 				objFrmStat.Close()
 				objTunerBoard.Close()
 				MessageBox.Show( _
-				 "A NV-T2xx tuner has been detected." & Chr(13) & Chr(10) & _
-				 Chr(13) & Chr(10) & _
+				 "A NV-T2xx tuner has been detected." & vbCrLf & _
+				 vbCrLf & _
 				 "Please exit the Tuner Configurator " & _
 				 "and run the T2 Configurator.", _
 				 "Tuner Version Error", MessageBoxButtons.OK, _
@@ -415,12 +415,12 @@ Partial Public Class fclsMain
 				MessageBox.Show( _
 				 "A NV-T2xxG tuner which is configured to run " & _
 				 "in NV-T2xx compatibility mode " & _
-				 "has been detected." & Chr(13) & Chr(10) & _
-				 Chr(13) & Chr(10) & _
+				 "has been detected." & vbCrLf & _
+				 vbCrLf & _
 				 "If the tuner is to be used with a NV-I8D Concerto, " & _
 				 "please run the T2 Configurator software instead of " & _
-				 "the T2G Configurator software." & Chr(13) & Chr(10) & _
-				 Chr(13) & Chr(10) & _
+				 "the T2G Configurator software." & vbCrLf & _
+				 vbCrLf & _
 				 "If you wish to convert the tuner to T2G operations " & _
 				 "for use with a NV-I8G Grand Concerto " & _
 				 "or for stand-alone operation, " & _
@@ -471,8 +471,8 @@ Partial Public Class fclsMain
 
                 If boolReturn = False Then
                     MessageBox.Show( _
-                     "Unable to retreive configruation from Tuner." & Chr(13) & _
-                     Chr(10) & "Please check power and " & _
+                     "Unable to retreive configruation from Tuner." & vbCr & _
+                     vbLf & "Please check power and " & _
                      "cable connections.", _
                      "Error communicating with Tuner", _
                      MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -483,8 +483,8 @@ Partial Public Class fclsMain
             Else
                 objFrmStat.Close()
                 MessageBox.Show( _
-                 "Unable to detect XM Tuner." & Chr(13) & _
-                 Chr(10) & "Please check power and " & _
+                 "Unable to detect XM Tuner." & vbCr & _
+                 vbLf & "Please check power and " & _
                  "cable connections.", _
                  "Error communicating with Tuner", _
                  MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -619,7 +619,7 @@ Partial Public Class fclsMain
 		
 		' For an FXG, the XM presets tab is removed only while FM presets is absent. It is then
 		' added back after FM presets further down, so the FM tab always comes before the XM tab.
-		' Other models never keep XM presets.
+		' DFG, Sirius, FAM and DAB never keep XM presets; DXG always does.
 		If (IsDfgModel Or IsSiriusModel Or IsFamModel Or IsDabModel Or (IsFxgModel And _
 		 (tclMain.TabPages.IndexOf(tabPresetsFM) = -1))) AndAlso _
 		 tclMain.TabPages.IndexOf(tabPresetsXM) <> -1 Then
@@ -748,14 +748,14 @@ Partial Public Class fclsMain
 		UpdateDisplay()
 
 		lnkFMInfoRadioLocator.Text = "To find a list of radio stations in an area, we recommend" & _
-		Chr(13) & Chr(10) & "www.radio-locator.com."
+		vbCrLf & "www.radio-locator.com."
 		' The first line is 57 characters and CR LF adds 2, so the link starts at 59, the first
 		' character of the second line. Its 21 characters cover the site name but not the closing
 		' period. Rewording the first line moves the link.
 		lnkFMInfoRadioLocator.LinkArea = New LinkArea(59, 21)
 
 		lnkAMInfoRadioLocator.Text = "To find a list of radio stations in an area, we recommend" & _
-		Chr(13) & Chr(10) & "www.radio-locator.com."
+		vbCrLf & "www.radio-locator.com."
 		lnkAMInfoRadioLocator.LinkArea = New LinkArea(59, 21)
 	End Sub
 

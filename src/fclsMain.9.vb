@@ -4,51 +4,51 @@ Partial Public Class fclsMain
     Inherits System.Windows.Forms.Form
 
     Private Sub ConfigUpdate()
-        Dim pvtEnabled As Boolean = Not Globals.g_objConfigData.IsReadOnly
+        Dim boolEnabled As Boolean = Not Globals.g_objConfigData.IsReadOnly
 
         ' This is a counter rather than a flag so nested updates balance, and the decrement at the
         ' end must stay paired with this increment.
         m_intInUpdate += 1  'skip change handlers
         'set the correct enable status for all fields
-        lblConfigModel.Enabled = pvtEnabled
-        cbxConfigModel.Enabled = pvtEnabled
+        lblConfigModel.Enabled = boolEnabled
+        cbxConfigModel.Enabled = boolEnabled
 
-        grpConfigNorlaNorNet.Enabled = pvtEnabled
+        grpConfigNorlaNorNet.Enabled = boolEnabled
 
-        chkConfigAutoOn.Enabled = pvtEnabled
+        chkConfigAutoOn.Enabled = boolEnabled
 
-        lblConfigBrightness.Enabled = pvtEnabled
-        cbxConfigBrightness.Enabled = pvtEnabled
+        lblConfigBrightness.Enabled = boolEnabled
+        cbxConfigBrightness.Enabled = boolEnabled
 
-        grpConfigRegion.Enabled = pvtEnabled
+        grpConfigRegion.Enabled = boolEnabled
 
-        grpConfigAux.Enabled = pvtEnabled
-        grpConfigAudio.Enabled = pvtEnabled
-        grpConfigTuning.Enabled = pvtEnabled
+        grpConfigAux.Enabled = boolEnabled
+        grpConfigAudio.Enabled = boolEnabled
+        grpConfigTuning.Enabled = boolEnabled
 
-        btnConfigReset.Enabled = pvtEnabled
+        btnConfigReset.Enabled = boolEnabled
 
-        chkConfigAntennaCheck.Enabled = pvtEnabled
-        cbxConfigAntennaX.Enabled = pvtEnabled
+        chkConfigAntennaCheck.Enabled = boolEnabled
+        cbxConfigAntennaX.Enabled = boolEnabled
 
-        chkConfigDisableAM.Enabled = pvtEnabled
-        chkConfigDisableFM.Enabled = pvtEnabled
-        chkConfigDisableWX.Enabled = pvtEnabled
-        chkConfigDisableSiriusA.Enabled = pvtEnabled
-        chkConfigDisableSiriusB.Enabled = pvtEnabled
+        chkConfigDisableAM.Enabled = boolEnabled
+        chkConfigDisableFM.Enabled = boolEnabled
+        chkConfigDisableWX.Enabled = boolEnabled
+        chkConfigDisableSiriusA.Enabled = boolEnabled
+        chkConfigDisableSiriusB.Enabled = boolEnabled
 
         'copy current config settings to form
-        If Globals.g_objConfigData.Model <= 2 Then
+        If Globals.g_objConfigData.Model <= Models.T2FXG Then
             'NorlaNor FM
             cbxConfigModel.SelectedIndex = Globals.g_objConfigData.Model
             ' Stored sources 1 to 6 map to list entries 0 to 5, so source 4 selects entry 3. A
             ' stored 0, or anything above 6, selects entry 6.
-            If (Globals.g_objConfigData.ConfigFM.bytSource(0) = 0) Or (Globals.g_objConfigData.ConfigFM.bytSource(0) > 6) Then
+            If (Globals.g_objConfigData.ConfigFM.bytSource(0) = Sources.StandAlone) Or (Globals.g_objConfigData.ConfigFM.bytSource(0) > Sources.Src6) Then
                 cbxConfigNorlaNorNetTunerA.SelectedIndex = 6
             Else
                 cbxConfigNorlaNorNetTunerA.SelectedIndex = Globals.g_objConfigData.ConfigFM.bytSource(0) - 1
             End If
-            If (Globals.g_objConfigData.ConfigFM.bytSource(1) = 0) Or (Globals.g_objConfigData.ConfigFM.bytSource(1) > 6) Then
+            If (Globals.g_objConfigData.ConfigFM.bytSource(1) = Sources.StandAlone) Or (Globals.g_objConfigData.ConfigFM.bytSource(1) > Sources.Src6) Then
                 cbxConfigNorlaNorNetTunerB.SelectedIndex = 6
             Else
                 cbxConfigNorlaNorNetTunerB.SelectedIndex = Globals.g_objConfigData.ConfigFM.bytSource(1) - 1
@@ -74,9 +74,9 @@ Partial Public Class fclsMain
             chkConfigAuxEnable.Checked = Globals.g_objConfigData.ConfigFM.boolAuxEnabled
 
             ' Aux gain is editable only when the config is writable and aux input is on.
-            lblConfigAuxGain.Enabled = pvtEnabled And Globals.g_objConfigData.ConfigFM.boolAuxEnabled
-            txtConfigAuxGain.Enabled = pvtEnabled And Globals.g_objConfigData.ConfigFM.boolAuxEnabled
-            tbcConfigAuxGain.Enabled = pvtEnabled And Globals.g_objConfigData.ConfigFM.boolAuxEnabled
+            lblConfigAuxGain.Enabled = boolEnabled And Globals.g_objConfigData.ConfigFM.boolAuxEnabled
+            txtConfigAuxGain.Enabled = boolEnabled And Globals.g_objConfigData.ConfigFM.boolAuxEnabled
+            tbcConfigAuxGain.Enabled = boolEnabled And Globals.g_objConfigData.ConfigFM.boolAuxEnabled
             ' Stored gain, level, balance and EQ values must lie within each TrackBar's Minimum
             ' and Maximum, or setting Value throws.
             tbcConfigAuxGain.Value = Globals.g_objConfigData.ConfigFM.intAuxGain
@@ -96,19 +96,19 @@ Partial Public Class fclsMain
             txtConfigAudioTrebleEQ.Text = tbcConfigAudioTrebleEQ.Value.ToString("+#0 dB;-#0 dB;0 dB")
 
             ' Brightness is stored as the list index itself, with no offset.
-            cbxConfigBrightness.SelectedIndex = CInt(Globals.g_objConfigData.ConfigFM.bytBrightLevel)
+            cbxConfigBrightness.SelectedIndex = Globals.g_objConfigData.ConfigFM.bytBrightLevel
 
             grpConfigTuningLevels.Visible = True
         Else
             'NorlaNor X
             cbxConfigModel.SelectedIndex = Globals.g_objConfigData.Model - 9 + 2 + 1
 
-            If (Globals.g_objConfigData.ConfigX.bytSource(0) = 0) Or (Globals.g_objConfigData.ConfigX.bytSource(0) > 6) Then
+            If (Globals.g_objConfigData.ConfigX.bytSource(0) = Sources.StandAlone) Or (Globals.g_objConfigData.ConfigX.bytSource(0) > Sources.Src6) Then
                 cbxConfigNorlaNorNetTunerA.SelectedIndex = 6
             Else
                 cbxConfigNorlaNorNetTunerA.SelectedIndex = Globals.g_objConfigData.ConfigX.bytSource(0) - 1
             End If
-            If (Globals.g_objConfigData.ConfigX.bytSource(1) = 0) Or (Globals.g_objConfigData.ConfigX.bytSource(1) > 6) Then
+            If (Globals.g_objConfigData.ConfigX.bytSource(1) = Sources.StandAlone) Or (Globals.g_objConfigData.ConfigX.bytSource(1) > Sources.Src6) Then
                 cbxConfigNorlaNorNetTunerB.SelectedIndex = 6
             Else
                 cbxConfigNorlaNorNetTunerB.SelectedIndex = Globals.g_objConfigData.ConfigX.bytSource(1) - 1
@@ -129,7 +129,7 @@ Partial Public Class fclsMain
             cbxConfigTuningLevelFM.SelectedIndex = Globals.g_objConfigData.ConfigX.bytSeekThresholdFM - 1
             cbxConfigTuningLevelAM.SelectedIndex = Globals.g_objConfigData.ConfigX.bytSeekThresholdAM - 1
 
-            cbxConfigBrightness.SelectedIndex = CInt(Globals.g_objConfigData.ConfigX.bytBrightLevel)
+            cbxConfigBrightness.SelectedIndex = Globals.g_objConfigData.ConfigX.bytBrightLevel
 
             ' Hidden for X models, even though their FM and AM thresholds are still loaded above.
             ' The WX threshold is handled only for ConfigFM.
@@ -148,9 +148,9 @@ Partial Public Class fclsMain
         ' Static keeps this flag between calls. Setting cbxConfigRegion.SelectedIndex below raises
         ' cbxConfigRegion_SelectedIndexChanged, which calls this method again; the flag makes that
         ' inner call return at once instead of recursing.
-        Static g_boolInUpdate As Boolean = False
-        If Not g_boolInUpdate Then
-            g_boolInUpdate = True
+        Static boolInRegionUpdate As Boolean = False
+        If Not boolInRegionUpdate Then
+            boolInRegionUpdate = True
 
             lblConfigPreEmphasis.Visible = Globals.g_boolAdvancedView And (IsDfgModel Or IsFxgModel Or IsSiriusModel Or IsFamModel Or IsDabModel)
             cbxConfigPreEmphasis.Visible = Globals.g_boolAdvancedView And (IsDfgModel Or IsFxgModel Or IsSiriusModel Or IsFamModel Or IsDabModel)
@@ -175,30 +175,30 @@ Partial Public Class fclsMain
 
             'set visible and enable state of custom region controls
             'first, is Custom set for our current region
-            Dim b_boolCustom As Boolean = False
-            ' If neither model test holds, b_boolCustom stays False and every custom field stays
+            Dim boolCustom As Boolean = False
+            ' If neither model test holds, boolCustom stays False and every custom field stays
             ' disabled.
             If (IsDfgModel Or IsFxgModel) Then
-                b_boolCustom = Globals.g_objConfigData.ConfigFM.bytRegion = clsConfigData.clsConfigFM.Regions.Custom
+                boolCustom = Globals.g_objConfigData.ConfigFM.bytRegion = clsConfigData.clsConfigFM.Regions.Custom
             End If
             If (IsSiriusModel Or IsFamModel Or IsDabModel) Then
-                b_boolCustom = Globals.g_objConfigData.ConfigX.bytRegion = clsConfigData.clsConfigX.Regions.Custom
+                boolCustom = Globals.g_objConfigData.ConfigX.bytRegion = clsConfigData.clsConfigX.Regions.Custom
             End If
 
-            lblConfigPreEmphasis.Enabled = b_boolCustom
-            cbxConfigPreEmphasis.Enabled = b_boolCustom
-            lblConfigFMMin.Enabled = b_boolCustom
-            nudConfigFMMin.Enabled = b_boolCustom
-            lblConfigFMMax.Enabled = b_boolCustom
-            nudConfigFMMax.Enabled = b_boolCustom
-            lblConfigFMStep.Enabled = b_boolCustom
-            nudConfigFMStep.Enabled = b_boolCustom
-            lblConfigAMMin.Enabled = b_boolCustom
-            nudConfigAMMin.Enabled = b_boolCustom
-            lblConfigAMMax.Enabled = b_boolCustom
-            nudConfigAMMax.Enabled = b_boolCustom
-            lblConfigAMStep.Enabled = b_boolCustom
-            nudConfigAMStep.Enabled = b_boolCustom
+            lblConfigPreEmphasis.Enabled = boolCustom
+            cbxConfigPreEmphasis.Enabled = boolCustom
+            lblConfigFMMin.Enabled = boolCustom
+            nudConfigFMMin.Enabled = boolCustom
+            lblConfigFMMax.Enabled = boolCustom
+            nudConfigFMMax.Enabled = boolCustom
+            lblConfigFMStep.Enabled = boolCustom
+            nudConfigFMStep.Enabled = boolCustom
+            lblConfigAMMin.Enabled = boolCustom
+            nudConfigAMMin.Enabled = boolCustom
+            lblConfigAMMax.Enabled = boolCustom
+            nudConfigAMMax.Enabled = boolCustom
+            lblConfigAMStep.Enabled = boolCustom
+            nudConfigAMStep.Enabled = boolCustom
 
             'populate region name combobox
             cbxConfigRegion.Items.Clear()
@@ -209,12 +209,12 @@ Partial Public Class fclsMain
                     cbxConfigRegion.Items.Add(clsConfigData.clsConfigFM.strRegions(i))
                 Next
                 If Globals.g_boolAdvancedView Or (Globals.g_objConfigData.ConfigFM.bytRegion = clsConfigData.clsConfigFM.Regions.Custom) Then
-                    cbxConfigRegion.Items.Add(clsConfigData.clsConfigFM.strRegions(4))
+                    cbxConfigRegion.Items.Add(clsConfigData.clsConfigFM.strRegions(clsConfigData.clsConfigFM.Regions.Custom))
                 End If
                 ' The combo index is the region value itself, so the order of strRegions must
                 ' match the region numbering. The fifth entry, strRegions(4), is listed only in
                 ' advanced view or when the stored region is Custom.
-                cbxConfigRegion.SelectedIndex = CInt(Globals.g_objConfigData.ConfigFM.bytRegion)
+                cbxConfigRegion.SelectedIndex = Globals.g_objConfigData.ConfigFM.bytRegion
 
                 ' Preset regions only display their fixed limits, and the fields stay disabled for
                 ' them. Only the Custom case reads stored limits.
@@ -254,7 +254,7 @@ Partial Public Class fclsMain
                         nudConfigAMMax.Value = 1602
                         nudConfigAMStep.Value = 9
                     Case clsConfigData.clsConfigFM.Regions.Custom
-                        cbxConfigPreEmphasis.SelectedIndex = CInt(Globals.g_objConfigData.ConfigFM.bytPreEmphasis)
+                        cbxConfigPreEmphasis.SelectedIndex = Globals.g_objConfigData.ConfigFM.bytPreEmphasis
                         ' ConfigFM keeps custom FM limits in hundredths: 8790 shows as 87.9 and a
                         ' step of 20 as 0.2. AM limits and step are stored as shown, unscaled. A
                         ' value outside the control's Minimum and Maximum makes the Value setter
@@ -274,9 +274,9 @@ Partial Public Class fclsMain
                     cbxConfigRegion.Items.Add(clsConfigData.clsConfigX.strRegions(i))
                 Next
                 If Globals.g_boolAdvancedView Or (Globals.g_objConfigData.ConfigX.bytRegion = clsConfigData.clsConfigX.Regions.Custom) Then
-                    cbxConfigRegion.Items.Add(clsConfigData.clsConfigX.strRegions(4))
+                    cbxConfigRegion.Items.Add(clsConfigData.clsConfigX.strRegions(clsConfigData.clsConfigX.Regions.Custom))
                 End If
-                cbxConfigRegion.SelectedIndex = CInt(Globals.g_objConfigData.ConfigX.bytRegion)
+                cbxConfigRegion.SelectedIndex = Globals.g_objConfigData.ConfigX.bytRegion
 
                 Select Case Globals.g_objConfigData.ConfigX.bytRegion
                     ' Same presets as the ConfigFM block, except that the USA AM maximum is 1710
@@ -314,7 +314,7 @@ Partial Public Class fclsMain
                         nudConfigAMMax.Value = 1602
                         nudConfigAMStep.Value = 9
                     Case clsConfigData.clsConfigX.Regions.Custom
-                        cbxConfigPreEmphasis.SelectedIndex = CInt(Globals.g_objConfigData.ConfigX.bytPreEmphasis)
+                        cbxConfigPreEmphasis.SelectedIndex = Globals.g_objConfigData.ConfigX.bytPreEmphasis
                         ' ConfigX keeps custom FM limits in thousandths, ten times finer than
                         ' ConfigFM: 87900 shows as 87.9 and a step of 200 as 0.2. The Value setter
                         ' throws if the result is outside the control's Minimum and Maximum.
@@ -327,18 +327,18 @@ Partial Public Class fclsMain
                 End Select
             End If
 
-            g_boolInUpdate = False
+            boolInRegionUpdate = False
         End If
     End Sub
 
     'Config Module
     Private Sub cbxConfigModel_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbxConfigModel.SelectedIndexChanged
-        Dim b_model As Integer = cbxConfigModel.SelectedIndex
+        Dim intModel As Integer = cbxConfigModel.SelectedIndex
         ' Combo entries 0 to 2 are the model number itself, and later entries skip six numbers.
         ' Index 3 stores Model 9, and ConfigUpdate maps it back with Model minus 6.
-        If b_model > 2 Then b_model += 6
-        If Globals.g_objConfigData.Model = b_model Then Exit Sub
-        Globals.g_objConfigData.Model = b_model
+        If intModel > 2 Then intModel += 6
+        If Globals.g_objConfigData.Model = intModel Then Exit Sub
+        Globals.g_objConfigData.Model = intModel
         ' The saved value is the mapped model number, not the combo index.
         Globals.g_keyUser.SetValue("DefaultModel", CInt(Globals.g_objConfigData.Model))
 
@@ -358,9 +358,9 @@ Partial Public Class fclsMain
         ' once this handler runs. The value goes to all three config copies so they stay equal
         ' whatever the model.
         If cbxConfigNorlaNorNetTunerA.SelectedIndex = 6 Then
-            Globals.g_objConfigData.ConfigFM.bytSource(0) = 0
-            Globals.g_objConfigData.ConfigXM.bytSource(0) = 0
-            Globals.g_objConfigData.ConfigX.bytSource(0) = 0
+            Globals.g_objConfigData.ConfigFM.bytSource(0) = Sources.StandAlone
+            Globals.g_objConfigData.ConfigXM.bytSource(0) = Sources.StandAlone
+            Globals.g_objConfigData.ConfigX.bytSource(0) = Sources.StandAlone
         Else
             Globals.g_objConfigData.ConfigFM.bytSource(0) = cbxConfigNorlaNorNetTunerA.SelectedIndex + 1
             Globals.g_objConfigData.ConfigXM.bytSource(0) = cbxConfigNorlaNorNetTunerA.SelectedIndex + 1
@@ -371,9 +371,9 @@ Partial Public Class fclsMain
 
     Private Sub cbxConfigNorlaNorNetTunerB_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbxConfigNorlaNorNetTunerB.SelectedIndexChanged
         If cbxConfigNorlaNorNetTunerB.SelectedIndex = 6 Then
-            Globals.g_objConfigData.ConfigFM.bytSource(1) = 0
-            Globals.g_objConfigData.ConfigXM.bytSource(1) = 0
-            Globals.g_objConfigData.ConfigX.bytSource(1) = 0
+            Globals.g_objConfigData.ConfigFM.bytSource(1) = Sources.StandAlone
+            Globals.g_objConfigData.ConfigXM.bytSource(1) = Sources.StandAlone
+            Globals.g_objConfigData.ConfigX.bytSource(1) = Sources.StandAlone
         Else
             Globals.g_objConfigData.ConfigFM.bytSource(1) = cbxConfigNorlaNorNetTunerB.SelectedIndex + 1
             Globals.g_objConfigData.ConfigXM.bytSource(1) = cbxConfigNorlaNorNetTunerB.SelectedIndex + 1

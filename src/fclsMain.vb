@@ -261,7 +261,7 @@ Partial Public Class fclsMain
 
 #Region "   Routine Variables   "
     'print variables
-    Private m_intPrintPage As Integer   'used to specify print page, can be categories, presets, audio...
+    Private m_intPrintPage As Integer   'print page number: 1 = config settings, 2 to 11 = presets, 12 = done
     ''' <summary>
     ''' This starts at zero like any Integer field and keeps its last value between print runs
     ''' unless something resets it.
@@ -269,20 +269,20 @@ Partial Public Class fclsMain
     Private m_intPrintBank As Integer
 
     'FM tuning range variables
-    Private decFMMin As Decimal     'define FM tuning ranges...these are used to force selectedindexchanged events for comboboxes and textchanged events for textboxes...
+    Private decFMMin As Decimal     'FM list grid (min, max, step) set by FMFill; FMUpdate uses it to find a row
     ''' <summary>
     ''' These are Decimal, the type NumericUpDown uses for its range and step. Decimal also keeps
     ''' steps like 0.1 exact, so a range of 87.5 to 108.0 by 0.1 gives exactly 206 points with no
     ''' drift at the top end.
     ''' </summary>
-    Private decFMMax As Decimal     'whenever the dev min, max or increment are changed
+    Private decFMMax As Decimal
     Private decFMInc As Decimal
     ''' <summary>
     ''' AM keeps its own range fields and update flag, so refreshing one band's range leaves the
     ''' other band's state untouched.
     ''' </summary>
-    Private decAMMin As Decimal     'define AM tuning ranges...these are used to force selectedindexchanged events for comboboxes and textchanged events for textboxes...
-    Private decAMMax As Decimal     'whenever the dev min, max or increment are changed
+    Private decAMMin As Decimal     'AM list grid (min, max, step) set by AMFill; AMUpdate uses it to find a row
+    Private decAMMax As Decimal
     Private decAMInc As Decimal
 
 #End Region

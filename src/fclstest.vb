@@ -34,7 +34,7 @@ Public Class fclsTest
         If objTunerBoard.Open() Then
             ' Each command is framed as "*T'<tuner>'" plus the command and a carriage return, e.g.
             ' "*T'A'ON".
-            objTunerBoard.Send("*T'A'" & strCmd & Chr(13))
+            objTunerBoard.Send("*T'A'" & strCmd & vbCr)
             objTunerBoard.Receive(strResp, 2000)
             objTunerBoard.Close()
         End If
@@ -42,7 +42,7 @@ Public Class fclsTest
         If Not chkTunerAOnly.Checked Then
             objTunerBoard = New clsTunerBoard(clsTunerBoard.Tuners.B)
             If objTunerBoard.Open() Then
-                objTunerBoard.Send("*T'B'" & strCmd & Chr(13))
+                objTunerBoard.Send("*T'B'" & strCmd & vbCr)
                 objTunerBoard.Receive(strResp, 2000)
                 objTunerBoard.Close()
             End If
@@ -135,12 +135,12 @@ Public Class fclsTest
                     g_objConfigData.UpdateSysVer()
                     ' Only the first intUsedBytes of RawFM are sent.
                     If Not objTunerBoard.SendConfig(g_objConfigData.RawFM, g_objConfigData.SignatureFM.intUsedBytes) Then
-                        MessageBox.Show("Unable to send configruation to Tuner." & Chr(13) & Chr(10) & _
+                        MessageBox.Show("Unable to send configruation to Tuner." & vbCrLf & _
                             "Please check power and cable connections.", "Error communicating with Tuner", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     End If
                     fForm.Close()
                 Else
-                    MessageBox.Show("Unable to detect Tuner." & Chr(13) & Chr(10) & _
+                    MessageBox.Show("Unable to detect Tuner." & vbCrLf & _
                         "Please check power and cable connections.", "Error communicating with Tuner", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 End If
                 ' Close runs whether or not Open succeeded.
