@@ -55,7 +55,7 @@ Partial Public Class fclsMain
 
         ' Tag holds a flat preset index across all banks. With 10 per bank, Tag 23 is bank 2,
         ' preset 3. With 20 per bank, Tag 23 is bank 1, preset 3.
-        If IsDfgModel Or IsFxgModel Then bytPresetsPerBank = 10 Else bytPresetsPerBank = 20
+        If IsDfgModel Or IsFxgModel Then bytPresetsPerBank = cg_intPresetsPerBank Else bytPresetsPerBank = cg_intPresetsPerBankX
         intPresetIndex = CInt(lvwPresets.SelectedItems(0).Tag) Mod bytPresetsPerBank
         intBankIndex = CInt(lvwPresets.SelectedItems(0).Tag) \ bytPresetsPerBank
 
@@ -100,7 +100,7 @@ Partial Public Class fclsMain
 
             'DFG/FXG: Preset Info: Band
             cbxPresetInfoBand.SelectedIndex = _
-                CByte(g_objConfigData.PresetFM(intBankIndex, intPresetIndex).bytBand)
+                g_objConfigData.PresetFM(intBankIndex, intPresetIndex).bytBand
 
             If g_objConfigData.PresetFM(intBankIndex, intPresetIndex).bytBand = _
                 clsConfigData.clsPresetFM.Bands.FM Then
@@ -206,7 +206,7 @@ Partial Public Class fclsMain
             'DFG/FXG: Preset Info: Advanced
             chkPresetInfoMono.Checked = g_objConfigData.PresetFM(intBankIndex, intPresetIndex).boolMono
             ' Combo order must match the bytHighCut values.
-            cbxPresetInfoHighCut.SelectedIndex = CByte(g_objConfigData.PresetFM(intBankIndex, intPresetIndex).bytHighCut)
+            cbxPresetInfoHighCut.SelectedIndex = g_objConfigData.PresetFM(intBankIndex, intPresetIndex).bytHighCut
             ' intVolume must lie within the track bar's Minimum..Maximum, or the assignment throws
             ' ArgumentOutOfRangeException.
             tbcPresetInfoLevel.Value = g_objConfigData.PresetFM(intBankIndex, intPresetIndex).intVolume
@@ -215,7 +215,7 @@ Partial Public Class fclsMain
 
         Else
 
-            'DXG/SXV: Preset Info: Name
+            'SIR/FAM/DAB: Preset Info: Name
             lblPresetInfoName.Enabled = (g_objConfigData.PresetX(intBankIndex, intPresetIndex).bytBand = _
                 clsConfigData.clsPresetX.Bands.FM) Or (g_objConfigData.PresetX(intBankIndex, intPresetIndex).bytBand = _
                 clsConfigData.clsPresetX.Bands.AM)
@@ -223,28 +223,28 @@ Partial Public Class fclsMain
                 clsConfigData.clsPresetX.Bands.FM) Or (g_objConfigData.PresetX(intBankIndex, intPresetIndex).bytBand = _
                 clsConfigData.clsPresetX.Bands.AM)
 
-            'DXG/SXV: Preset Info: Frequency
+            'SIR/FAM/DAB: Preset Info: Frequency
             lblPresetInfoFrequency.Enabled = m_boolPresetDefined
             nudPresetInfoFrequency.Enabled = m_boolPresetDefined
 
-            'DXG/SXV: Preset Info: Station
+            'SIR/FAM/DAB: Preset Info: Station
             lblPresetInfoStation.Enabled = True
             cbxPresetInfoStationSirius.Enabled = True
             cbxPresetInfoStationDAB.Enabled = True
 
-            'DXG/SXV: Preset Info: Name
+            'SIR/FAM/DAB: Preset Info: Name
             If boolSkipName = False Then txtPresetInfoName.Text = g_objConfigData.PresetX(intBankIndex, intPresetIndex).strName
 
-            'DXG/SXV: Preset Info: Favorite
+            'SIR/FAM/DAB: Preset Info: Favorite
             chkPresetInfoFavorite.Checked = g_objConfigData.PresetX(intBankIndex, intPresetIndex).boolIsFavorite
 
-            'DXG/SXV: Preset Info: Band
+            'SIR/FAM/DAB: Preset Info: Band
             cbxPresetInfoBand.SelectedIndex = g_objConfigData.PresetX(intBankIndex, intPresetIndex).IndexFromBand()
 
             If g_objConfigData.PresetX(intBankIndex, intPresetIndex).bytBand = _
                 clsConfigData.clsPresetX.Bands.FM Then
 
-                'DXG/SXV: Preset Info: Frequency: FM
+                'SIR/FAM/DAB: Preset Info: Frequency: FM
                 If g_objConfigData.ConfigX.bytRegion = clsConfigData.clsConfigX.Regions.USA Then
                     decLowCut = 87.9
                     decHighCut = 107.9
@@ -280,7 +280,7 @@ Partial Public Class fclsMain
             ElseIf g_objConfigData.PresetX(intBankIndex, intPresetIndex).bytBand = _
                 clsConfigData.clsPresetX.Bands.AM Then
 
-                'DXG/SXV: Preset Info: Frequency: AM
+                'SIR/FAM/DAB: Preset Info: Frequency: AM
                 If g_objConfigData.ConfigX.bytRegion = clsConfigData.clsConfigX.Regions.USA Then
                     decLowCut = 530
                     decHighCut = 1710
@@ -314,13 +314,13 @@ Partial Public Class fclsMain
             ElseIf g_objConfigData.PresetX(intBankIndex, intPresetIndex).bytBand = _
                 clsConfigData.clsPresetX.Bands.SIRIUS Then
 
-                'DXG/SXV: Preset Info: Frequency: Sirius
+                'SIR/FAM/DAB: Preset Info: Frequency: Sirius
                 boolShowFrequency = False
                 boolShowSiriusStation = True
                 ' The Sirius channel is the low byte of intFreq. For example, 300 Mod 256 = 44.
                 decValue = g_objConfigData.PresetX(intBankIndex, intPresetIndex).intFreq Mod 256
 
-                'DXG/SXV: Preset Info: Station: Sirius
+                'SIR/FAM/DAB: Preset Info: Station: Sirius
                 Dim boolMatchFound As Boolean = False
                 Dim c_clsChannel As clsSiriusChannel
                 For i As Integer = 0 To (g_listSiriusChannels.Count - 1)
@@ -338,12 +338,12 @@ Partial Public Class fclsMain
             ElseIf g_objConfigData.PresetX(intBankIndex, intPresetIndex).bytBand = _
                 clsConfigData.clsPresetX.Bands.DAB Then
 
-                'DXG/SXV: Preset Info: Frequency: DAB
+                'SIR/FAM/DAB: Preset Info: Frequency: DAB
                 boolShowFrequency = False
                 boolShowDABStation = True
                 decValue = g_objConfigData.PresetX(intBankIndex, intPresetIndex).intFreq
 
-                'DXG/SXV: Preset Info: Station: DAB
+                'SIR/FAM/DAB: Preset Info: Station: DAB
                 Dim boolMatchFound As Boolean = False
                 Dim c_clsChannel As clsDABChannel
                 For i As Integer = 0 To (g_listDABChannels.Count - 1)
@@ -369,7 +369,7 @@ Partial Public Class fclsMain
         'Preset Info
         grpPresetInfo.Enabled = Not (g_objConfigData.IsReadOnly)
 
-        'DXG/SXV: Preset Info: Frequency
+        'Preset Info: Frequency/Station visibility
         lblPresetInfoFrequency.Visible = boolShowFrequency
         nudPresetInfoFrequency.Visible = boolShowFrequency
         lblPresetInfoStation.Visible = Not (boolShowFrequency)
@@ -430,7 +430,7 @@ Partial Public Class fclsMain
 
         End If
 
-        If IsDfgModel Or IsDxgModel Or IsFxgModel Then bytPresetsPerBank = 10 Else bytPresetsPerBank = 20
+        If IsDfgModel Or IsDxgModel Or IsFxgModel Then bytPresetsPerBank = cg_intPresetsPerBank Else bytPresetsPerBank = cg_intPresetsPerBankX
         intPresetIndex = CInt(lvwPresets.SelectedItems(0).Tag) Mod bytPresetsPerBank
         intBankIndex = CInt(lvwPresets.SelectedItems(0).Tag) \ bytPresetsPerBank
 
@@ -455,13 +455,13 @@ Partial Public Class fclsMain
 
     Private Sub btnPresetBankAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPresetBankAdd.Click
 
-        Dim c_boolUpdateFM As Boolean
-        Dim c_boolUpdateX As Boolean
+        Dim c_boolBanksFullFM As Boolean
+        Dim c_boolBanksFullX As Boolean
 
         ' Stops when the current model's family has no room for another bank.
-        If IsDfgModel Or IsFxgModel Then c_boolUpdateFM = Not (g_objConfigData.boolCanAddBankFM) Else c_boolUpdateFM = False
-        If IsSiriusModel Or IsFamModel Or IsDabModel Then c_boolUpdateX = Not (g_objConfigData.boolCanAddBankX) Else c_boolUpdateX = False
-        If c_boolUpdateFM Or c_boolUpdateX Then Exit Sub
+        If IsDfgModel Or IsFxgModel Then c_boolBanksFullFM = Not (g_objConfigData.boolCanAddBankFM) Else c_boolBanksFullFM = False
+        If IsSiriusModel Or IsFamModel Or IsDabModel Then c_boolBanksFullX = Not (g_objConfigData.boolCanAddBankX) Else c_boolBanksFullX = False
+        If c_boolBanksFullFM Or c_boolBanksFullX Then Exit Sub
 
         Dim c_frmName As New fclsPromptString
         c_frmName.Text = "New Preset Bank"
@@ -474,12 +474,12 @@ Partial Public Class fclsMain
                 If IsDfgModel Or IsFxgModel Then
                     ' Puts the name in the first bank whose name is empty. FM models have 10 bank
                     ' slots and the other models have 5. Erase frees a slot by clearing its name.
-                    For i = 0 To 9
+                    For i = 0 To cg_intPresetBanks - 1
                         If g_objConfigData.strPresetBankFM(i) = "" Then Exit For
                     Next i
                     g_objConfigData.strPresetBankFM(i) = c_frmName.txtText.Text
                 Else
-                    For i = 0 To 4
+                    For i = 0 To cg_intPresetBanksX - 1
                         If g_objConfigData.strPresetBankX(i) = "" Then Exit For
                     Next i
                     g_objConfigData.strPresetBankX(i) = c_frmName.txtText.Text
@@ -500,7 +500,7 @@ Partial Public Class fclsMain
         Dim intPresetIndex As Integer
         Dim bytPresetsPerBank As Byte
 
-        If IsDfgModel Or IsFxgModel Then bytPresetsPerBank = 10 Else bytPresetsPerBank = 20
+        If IsDfgModel Or IsFxgModel Then bytPresetsPerBank = cg_intPresetsPerBank Else bytPresetsPerBank = cg_intPresetsPerBankX
 
         ' The bank comes from the selected preset's Tag, using the same split as the selection
         ' handler.
@@ -543,7 +543,7 @@ Partial Public Class fclsMain
         Dim intBankIndex As Integer
         Dim bytPresetsPerBank As Byte
 
-        If IsDfgModel Or IsFxgModel Then bytPresetsPerBank = 10 Else bytPresetsPerBank = 20
+        If IsDfgModel Or IsFxgModel Then bytPresetsPerBank = cg_intPresetsPerBank Else bytPresetsPerBank = cg_intPresetsPerBankX
 
         If Not (IsNothing(lvwPresets.SelectedItems)) Then
 
@@ -564,12 +564,12 @@ Partial Public Class fclsMain
                     ' is replaced by a new default object. The loop bounds match the presets per
                     ' bank: 10 on FM models, 20 on the others.
                     g_objConfigData.strPresetBankFM(intBankIndex) = ""
-                    For j As Integer = 0 To 9
+                    For j As Integer = 0 To cg_intPresetsPerBank - 1
                         g_objConfigData.PresetFM(intBankIndex, j) = New clsConfigData.clsPresetFM
                     Next j
                 Else
                     g_objConfigData.strPresetBankX(intBankIndex) = ""
-                    For j As Integer = 0 To 19
+                    For j As Integer = 0 To cg_intPresetsPerBankX - 1
                         g_objConfigData.PresetX(intBankIndex, j) = New clsConfigData.clsPresetX
                     Next j
                 End If
@@ -590,7 +590,7 @@ Partial Public Class fclsMain
         Dim intPresetIndex As Integer
         Dim bytPresetsPerBank As Byte
 
-        If IsDfgModel Or IsFxgModel Then bytPresetsPerBank = 10 Else bytPresetsPerBank = 20
+        If IsDfgModel Or IsFxgModel Then bytPresetsPerBank = cg_intPresetsPerBank Else bytPresetsPerBank = cg_intPresetsPerBankX
 
         If Not (IsNothing(lvwPresets.SelectedItems)) Then
             If lvwPresets.SelectedItems.Count = 0 Then Exit Sub
@@ -624,7 +624,7 @@ Partial Public Class fclsMain
         Dim intPresetIndex As Integer
         Dim bytPresetsPerBank As Byte
 
-        If IsDfgModel Or IsFxgModel Then bytPresetsPerBank = 10 Else bytPresetsPerBank = 20
+        If IsDfgModel Or IsFxgModel Then bytPresetsPerBank = cg_intPresetsPerBank Else bytPresetsPerBank = cg_intPresetsPerBankX
 
         If IsNothing(lvwPresets.SelectedItems) OrElse
             lvwPresets.SelectedItems.Count = 0 Then Return

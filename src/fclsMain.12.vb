@@ -14,23 +14,23 @@ Partial Public Class fclsMain
     ''' </summary>
     Private Sub nudPresetInfoFrequency_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles nudPresetInfoFrequency.ValueChanged
         Dim intBank, intPreset As Integer
-        Dim intPresets As Integer
+        Dim intPresetsPerBank As Integer
 
-        ' Make sure this is an FM preset.
+        ' FM models keep 10 presets per bank, the others 20.
         If IsDfgModel Or IsFxgModel Then
             ' This is an FM preset.
-            intPresets = 10
+            intPresetsPerBank = cg_intPresetsPerBank
         Else
             ' This is a DAB, SIR or FAM preset.
-            intPresets = 20
+            intPresetsPerBank = cg_intPresetsPerBankX
         End If
 
         If Not IsNothing(lvwPresets.SelectedItems) Then
             If lvwPresets.SelectedItems.Count = 0 Then Exit Sub
             ' The list item Tag holds bank * presets-per-bank + preset. With 20 per bank, Tag 23
             ' gives bank 1, preset 3. With 10 per bank it gives bank 2, preset 3.
-            intPreset = CInt(lvwPresets.SelectedItems(0).Tag) Mod intPresets
-            intBank = CInt(lvwPresets.SelectedItems(0).Tag) \ intPresets
+            intPreset = CInt(lvwPresets.SelectedItems(0).Tag) Mod intPresetsPerBank
+            intBank = CInt(lvwPresets.SelectedItems(0).Tag) \ intPresetsPerBank
 
             If IsDfgModel Or IsFxgModel Then
                 If g_objConfigData.PresetFM(intBank, intPreset).bytBand = clsConfigData.clsPresetFM.Bands.FM Then
@@ -40,7 +40,7 @@ Partial Public Class fclsMain
                 ElseIf g_objConfigData.PresetFM(intBank, intPreset).bytBand = clsConfigData.clsPresetFM.Bands.AM Then
                     g_objConfigData.PresetFM(intBank, intPreset).intFreq = CInt(nudPresetInfoFrequency.Value)
                 ElseIf g_objConfigData.PresetFM(intBank, intPreset).bytBand = clsConfigData.clsPresetFM.Bands.WX Then
-                    g_objConfigData.PresetFM(intBank, intPreset).intFreq = CInt(nudPresetInfoFrequency.Value + 11)
+                    g_objConfigData.PresetFM(intBank, intPreset).intFreq = CInt(nudPresetInfoFrequency.Value + cm_intWXOffset)
                 End If
             Else
                 If g_objConfigData.PresetX(intBank, intPreset).bytBand = clsConfigData.clsPresetX.Bands.FM Then
@@ -73,8 +73,8 @@ Partial Public Class fclsMain
 
         If Not IsNothing(lvwPresets.SelectedItems) Then
             If lvwPresets.SelectedItems.Count = 0 Then Exit Sub
-            intPreset = CInt(lvwPresets.SelectedItems(0).Tag) Mod 20
-            intBank = CInt(lvwPresets.SelectedItems(0).Tag) \ 20
+            intPreset = CInt(lvwPresets.SelectedItems(0).Tag) Mod cg_intPresetsPerBankX
+            intBank = CInt(lvwPresets.SelectedItems(0).Tag) \ cg_intPresetsPerBankX
 
             If cbxPresetInfoStationSirius.SelectedIndex <> 0 Then
                 ' Combobox item 0 is the empty choice, so combobox index n maps to channel list
@@ -83,7 +83,7 @@ Partial Public Class fclsMain
                 g_objConfigData.PresetX(intBank, intPreset).strName = objSiriusChannel.strName
                 ' The channel number goes in the low 16 bits and the SID from bit 16 up. For
                 ' example, channel 5 with SID 3 stores 5 + 3 * 65536 = 196613.
-                g_objConfigData.PresetX(intBank, intPreset).intFreq = CInt(objSiriusChannel.bytChannelNumber + objSiriusChannel.bytSID * 65536)
+                g_objConfigData.PresetX(intBank, intPreset).intFreq = objSiriusChannel.bytChannelNumber + objSiriusChannel.bytSID * 65536
                 m_boolPresetDefined = True
             Else
                 g_objConfigData.PresetX(intBank, intPreset).strName = ""
@@ -113,8 +113,8 @@ Partial Public Class fclsMain
 
         If Not IsNothing(lvwPresets.SelectedItems) Then
             If lvwPresets.SelectedItems.Count = 0 Then Exit Sub
-            intPreset = CInt(lvwPresets.SelectedItems(0).Tag) Mod 20
-            intBank = CInt(lvwPresets.SelectedItems(0).Tag) \ 20
+            intPreset = CInt(lvwPresets.SelectedItems(0).Tag) Mod cg_intPresetsPerBankX
+            intBank = CInt(lvwPresets.SelectedItems(0).Tag) \ cg_intPresetsPerBankX
 
             If cbxPresetInfoStationDAB.SelectedIndex <> 0 Then
                 ' Combobox item 0 is the empty choice, so combobox index n maps to channel list
@@ -143,15 +143,15 @@ Partial Public Class fclsMain
     End Sub
 #End Region
 
-#Region "Preset Info Event Handlers - FAMILY"
+#Region "Preset Info Event Handlers - Common"
     Private Sub chkPresetInfoMono_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkPresetInfoMono.CheckedChanged
         Dim intBank, intPreset As Integer
 
         If Not IsNothing(lvwPresets.SelectedItems) Then
             If lvwPresets.SelectedItems.Count = 0 Then Exit Sub
             ' Uses 10 per bank to match the PresetFM layout this handler writes.
-            intPreset = CInt(lvwPresets.SelectedItems(0).Tag) Mod 10
-            intBank = CInt(lvwPresets.SelectedItems(0).Tag) \ 10
+            intPreset = CInt(lvwPresets.SelectedItems(0).Tag) Mod cg_intPresetsPerBank
+            intBank = CInt(lvwPresets.SelectedItems(0).Tag) \ cg_intPresetsPerBank
 
             g_objConfigData.PresetFM(intBank, intPreset).boolMono = chkPresetInfoMono.Checked
             PresetInfoUpdate(False)
@@ -167,8 +167,8 @@ Partial Public Class fclsMain
         If Not IsNothing(lvwPresets.SelectedItems) Then
             If lvwPresets.SelectedItems.Count = 0 Then Exit Sub
             ' Uses 20 per bank to match the PresetX layout this handler writes.
-            intPreset = CInt(lvwPresets.SelectedItems(0).Tag) Mod 20
-            intBank = CInt(lvwPresets.SelectedItems(0).Tag) \ 20
+            intPreset = CInt(lvwPresets.SelectedItems(0).Tag) Mod cg_intPresetsPerBankX
+            intBank = CInt(lvwPresets.SelectedItems(0).Tag) \ cg_intPresetsPerBankX
 
             g_objConfigData.PresetX(intBank, intPreset).boolIsFavorite = chkPresetInfoFavorite.Checked
             PresetInfoUpdate(False)
@@ -184,12 +184,12 @@ Partial Public Class fclsMain
         If Not IsNothing(lvwPresets.SelectedItems) Then
             If lvwPresets.SelectedItems.Count = 0 Then Exit Sub
             ' Uses 10 per bank to match the PresetFM layout this handler writes.
-            intPreset = CInt(lvwPresets.SelectedItems(0).Tag) Mod 10
-            intBank = CInt(lvwPresets.SelectedItems(0).Tag) \ 10
+            intPreset = CInt(lvwPresets.SelectedItems(0).Tag) Mod cg_intPresetsPerBank
+            intBank = CInt(lvwPresets.SelectedItems(0).Tag) \ cg_intPresetsPerBank
 
             ' The combobox index is stored as the HighCutFreqs value, so the item order must match
             ' the enum values.
-            g_objConfigData.PresetFM(intBank, intPreset).bytHighCut = CType(CByte(cbxPresetInfoHighCut.SelectedIndex), clsConfigData.clsPresetFM.HighCutFreqs)
+            g_objConfigData.PresetFM(intBank, intPreset).bytHighCut = CType(cbxPresetInfoHighCut.SelectedIndex, clsConfigData.clsPresetFM.HighCutFreqs)
             PresetInfoUpdate(False)
             PresetItemUpdate(intBank, intPreset)
 
@@ -202,8 +202,8 @@ Partial Public Class fclsMain
 
         If Not IsNothing(lvwPresets.SelectedItems) Then
             If lvwPresets.SelectedItems.Count = 0 Then Exit Sub
-            intPreset = CInt(lvwPresets.SelectedItems(0).Tag) Mod 10
-            intBank = CInt(lvwPresets.SelectedItems(0).Tag) \ 10
+            intPreset = CInt(lvwPresets.SelectedItems(0).Tag) Mod cg_intPresetsPerBank
+            intBank = CInt(lvwPresets.SelectedItems(0).Tag) \ cg_intPresetsPerBank
 
             g_objConfigData.PresetFM(intBank, intPreset).intVolume = tbcPresetInfoLevel.Value
             ' The format gives "+3 dB" for positive values, "-3 dB" for negative ones and "0 dB"
@@ -224,14 +224,14 @@ Partial Public Class fclsMain
 
             ' The PresetX models use 20 presets per bank and the other models use 10.
             If IsSiriusModel Or IsFamModel Or IsDabModel Then
-                intPreset = CInt(lvwPresets.SelectedItems(0).Tag) Mod 20
-                intBank = CInt(lvwPresets.SelectedItems(0).Tag) \ 20
+                intPreset = CInt(lvwPresets.SelectedItems(0).Tag) Mod cg_intPresetsPerBankX
+                intBank = CInt(lvwPresets.SelectedItems(0).Tag) \ cg_intPresetsPerBankX
 
                 ' A new instance returns every field of the preset to its default.
                 g_objConfigData.PresetX(intBank, intPreset) = New clsConfigData.clsPresetX
             Else
-                intPreset = CInt(lvwPresets.SelectedItems(0).Tag) Mod 10
-                intBank = CInt(lvwPresets.SelectedItems(0).Tag) \ 10
+                intPreset = CInt(lvwPresets.SelectedItems(0).Tag) Mod cg_intPresetsPerBank
+                intBank = CInt(lvwPresets.SelectedItems(0).Tag) \ cg_intPresetsPerBank
 
                 g_objConfigData.PresetFM(intBank, intPreset) = New clsConfigData.clsPresetFM
             End If
@@ -257,12 +257,12 @@ Partial Public Class fclsMain
                 "  If the channel list has blanks, wait a few minutes and retrieve the list again.", "Retrieve SIRIUS Channel List", MessageBoxButtons.OKCancel, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.Cancel) Then
                 Exit Sub
             Else
-                Dim fclsUpdate As New fclsUpdateTuner
+                Dim frmUpdateTuner As New fclsUpdateTuner
                 ' Channel lists are always read from tuner A.
                 Dim tbdTuner As New clsTunerBoard(clsTunerBoard.Tuners.A)
 
                 ' bring up the progress window.
-                fclsUpdate.Show()
+                frmUpdateTuner.Show()
 
                 ' Open the selected tuner board.
                 boolSuccess = tbdTuner.Open()
@@ -271,15 +271,15 @@ Partial Public Class fclsMain
                 ' board is closed in either case.
                 If Not tbdTuner.BoardType = Boards.SIR Or Not boolSuccess Then
                     ' The selected tuner is not a SIRIUS tuner.
-                    fclsUpdate.Close()
+                    frmUpdateTuner.Close()
                     tbdTuner.Close()
                     MessageBox.Show("Selected tuner is not a SIRIUS tuner.", "Error communicating with Tuner", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     Exit Sub
                 End If
 
                 ' Set the tuner's status control.
-                tbdTuner.SetStatusControl(fclsUpdate.lvwStatus)
-                tbdTuner.SetProgressBar(fclsUpdate.progStatus)
+                tbdTuner.SetStatusControl(frmUpdateTuner.lvwStatus)
+                tbdTuner.SetProgressBar(frmUpdateTuner.progStatus)
 
                 ' Resize the array.
                 ReDim strChannels(0)
@@ -307,7 +307,7 @@ Partial Public Class fclsMain
                     PresetInfoStationFillSirius()
                 End If
                 ' Close everything up.
-                fclsUpdate.Close()
+                frmUpdateTuner.Close()
                 ' The progress window and the board are closed whether or not the retrieval
                 ' succeeded.
                 tbdTuner.Close()
@@ -318,11 +318,11 @@ Partial Public Class fclsMain
                 "If the channel list is incomplete, Perform a DAB Full Scan and retrieve the list again.", "Retrieve DAB Channel List", MessageBoxButtons.OKCancel, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.Cancel) Then
                 Exit Sub
             Else
-                Dim fclsUpdate As New fclsUpdateTuner
+                Dim frmUpdateTuner As New fclsUpdateTuner
                 Dim tbdTuner As New clsTunerBoard(clsTunerBoard.Tuners.A)
 
                 ' bring up the progress window.
-                fclsUpdate.Show()
+                frmUpdateTuner.Show()
 
                 ' Open the selected tuner board.
                 boolSuccess = tbdTuner.Open()
@@ -331,15 +331,15 @@ Partial Public Class fclsMain
                 ' board is closed in either case.
                 If Not tbdTuner.BoardType = Boards.DAB Or Not boolSuccess Then
                     ' The selected tuner is not a DAB tuner.
-                    fclsUpdate.Close()
+                    frmUpdateTuner.Close()
                     tbdTuner.Close()
                     MessageBox.Show("Selected tuner is not a DAB tuner.", "Error communicating with Tuner", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     Exit Sub
                 End If
 
                 ' Set the tuner's status control.
-                tbdTuner.SetStatusControl(fclsUpdate.lvwStatus)
-                tbdTuner.SetProgressBar(fclsUpdate.progStatus)
+                tbdTuner.SetStatusControl(frmUpdateTuner.lvwStatus)
+                tbdTuner.SetProgressBar(frmUpdateTuner.progStatus)
 
                 ' Resize the array.
                 ReDim strChannels(0)
@@ -367,7 +367,7 @@ Partial Public Class fclsMain
                     PresetInfoStationFillDAB()
                 End If
                 ' Close everything up.
-                fclsUpdate.Close()
+                frmUpdateTuner.Close()
                 ' The progress window and the board are closed whether or not the retrieval
                 ' succeeded.
                 tbdTuner.Close()
@@ -438,19 +438,19 @@ Partial Public Class fclsMain
 
         For Each lviItem In lvwCategories.Items
             ' The Tag must hold a boxed Byte for this conversion to match the category number.
-            If CType(lviItem.Tag, Byte) = CByte(bytCat) Then
+            If CType(lviItem.Tag, Byte) = bytCat Then
                 ' The item was found, update.
-                lviItem.SubItems(0).Text = g_objConfigData.strCategory(CByte(bytCat))
+                lviItem.SubItems(0).Text = g_objConfigData.strCategory(bytCat)
 
                 ' The display bit drives the On/Off column. The UsedButNoDisplay bit drives the
                 ' used column below.
-                If (g_objConfigData.bytCategoryStatus(CByte(bytCat)) And clsConfigData.CategoryStatus.maskDisplay) <> 0 Then
+                If (g_objConfigData.bytCategoryStatus(bytCat) And clsConfigData.CategoryStatus.maskDisplay) <> 0 Then
                     lviItem.SubItems(1).Text = "On"
                 Else
                     lviItem.SubItems(1).Text = "Off"
                 End If
 
-                If (g_objConfigData.bytCategoryStatus(CByte(bytCat)) And clsConfigData.CategoryStatus.UsedButNoDisplay) <> 0 Then
+                If (g_objConfigData.bytCategoryStatus(bytCat) And clsConfigData.CategoryStatus.UsedButNoDisplay) <> 0 Then
                     lviItem.SubItems(2).Text = "Yes"
                 Else
                     lviItem.SubItems(2).Text = "No"
@@ -478,7 +478,7 @@ Partial Public Class fclsMain
             If lvwCategories.SelectedItems.Count = 0 Then Exit Sub
             bytCat = CType(CType(lvwCategories.SelectedItems(0).Tag, Byte), clsConfigData.clsFreqTables.clsFreqTableEntry.Categories)
             ' Xor flips only the display bit and leaves the used bit as it is.
-            g_objConfigData.bytCategoryStatus(CByte(bytCat)) = CType(g_objConfigData.bytCategoryStatus(CByte(bytCat)) Xor clsConfigData.CategoryStatus.maskDisplay, clsConfigData.CategoryStatus)
+            g_objConfigData.bytCategoryStatus(bytCat) = g_objConfigData.bytCategoryStatus(bytCat) Xor clsConfigData.CategoryStatus.maskDisplay
             CategoryUpdate(bytCat)
             SetModified()
         End If
@@ -547,7 +547,7 @@ Partial Public Class fclsMain
             bytCategory = CType(CType(lvwCategories.SelectedItems(0).Tag, Byte), clsConfigData.clsFreqTables.clsFreqTableEntry.Categories)
 
             ' Check if the category is used.
-            If (g_objConfigData.bytCategoryStatus(CByte(bytCategory)) And clsConfigData.CategoryStatus.UsedButNoDisplay) <> 0 Then
+            If (g_objConfigData.bytCategoryStatus(bytCategory) And clsConfigData.CategoryStatus.UsedButNoDisplay) <> 0 Then
                 If MessageBox.Show("Category in use by at least one frequency." & vbCrLf & vbCrLf & _
                   "Are you sure you want to delete this category?", "Category Delete", MessageBoxButtons.YesNo, _
                   MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) <> Windows.Forms.DialogResult.Yes Then
@@ -564,10 +564,10 @@ Partial Public Class fclsMain
             Next
 
             ' Delete the category.
-            g_objConfigData.strCategory(CByte(bytCategory)) = ""
+            g_objConfigData.strCategory(bytCategory) = ""
             ' Both the name and the status are cleared, so the slot counts as free for a later
             ' Add.
-            g_objConfigData.bytCategoryStatus(CByte(bytCategory)) = clsConfigData.CategoryStatus.Undefined
+            g_objConfigData.bytCategoryStatus(bytCategory) = clsConfigData.CategoryStatus.Undefined
             CategoriesFill()
             SetModified()
         End If
@@ -594,7 +594,7 @@ Partial Public Class fclsMain
             fclsPrompt.lblLabel.Text = "Name:"
 
             ' Set the textbox's text and max length.
-            fclsPrompt.txtText.Text = g_objConfigData.strCategory(CByte(bytCategory))
+            fclsPrompt.txtText.Text = g_objConfigData.strCategory(bytCategory)
             fclsPrompt.txtText.MaxLength = 16
 
             ' Show the dialog.
@@ -608,14 +608,14 @@ Partial Public Class fclsMain
                 End If
 
                 ' Check if another category already has the name, as Add does.
-                If strText <> g_objConfigData.strCategory(CByte(bytCategory)) AndAlso Array.IndexOf(g_objConfigData.strCategory, strText) >= 0 Then
+                If strText <> g_objConfigData.strCategory(bytCategory) AndAlso Array.IndexOf(g_objConfigData.strCategory, strText) >= 0 Then
                     MessageBox.Show("Category name already exists.", "Category Rename", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     Exit Sub
                 End If
 
                 ' The new name replaces the old one in the same slot, so frequencies using this
                 ' category keep their reference.
-                g_objConfigData.strCategory(CByte(bytCategory)) = strText
+                g_objConfigData.strCategory(bytCategory) = strText
                 CategoryUpdate(bytCategory)
                 SetModified()
             End If
@@ -645,7 +645,7 @@ Partial Public Class fclsMain
         If g_objConfigData.ConfigFM.boolFineTuningEnabled Then
             ' Fine tuning overrides the configured step with 0.05, which matches the table
             ' granularity.
-            decFMInc = CType(0.05, Decimal)
+            decFMInc = 0.05D
         End If
 
         ' Add all items from the frequency table.
@@ -691,22 +691,22 @@ Partial Public Class fclsMain
 
         ' Set the categories (4).
         If g_objConfigData.FreqTables.FMFreqTable(intFreqIndex).bytCategory(0) <> 0 Then
-            lvwFM.Items.Item(intItemIndex).SubItems.Item(3).Text = g_objConfigData.strCategory(CInt(g_objConfigData.FreqTables.FMFreqTable(intFreqIndex).bytCategory(0)))
+            lvwFM.Items.Item(intItemIndex).SubItems.Item(3).Text = g_objConfigData.strCategory(g_objConfigData.FreqTables.FMFreqTable(intFreqIndex).bytCategory(0))
         Else
             lvwFM.Items.Item(intItemIndex).SubItems.Item(3).Text = ""
         End If
         If g_objConfigData.FreqTables.FMFreqTable(intFreqIndex).bytCategory(1) <> 0 Then
-            lvwFM.Items.Item(intItemIndex).SubItems.Item(4).Text = g_objConfigData.strCategory(CInt(g_objConfigData.FreqTables.FMFreqTable(intFreqIndex).bytCategory(1)))
+            lvwFM.Items.Item(intItemIndex).SubItems.Item(4).Text = g_objConfigData.strCategory(g_objConfigData.FreqTables.FMFreqTable(intFreqIndex).bytCategory(1))
         Else
             lvwFM.Items.Item(intItemIndex).SubItems.Item(4).Text = ""
         End If
         If g_objConfigData.FreqTables.FMFreqTable(intFreqIndex).bytCategory(2) <> 0 Then
-            lvwFM.Items.Item(intItemIndex).SubItems.Item(5).Text = g_objConfigData.strCategory(CInt(g_objConfigData.FreqTables.FMFreqTable(intFreqIndex).bytCategory(2)))
+            lvwFM.Items.Item(intItemIndex).SubItems.Item(5).Text = g_objConfigData.strCategory(g_objConfigData.FreqTables.FMFreqTable(intFreqIndex).bytCategory(2))
         Else
             lvwFM.Items.Item(intItemIndex).SubItems.Item(5).Text = ""
         End If
         If g_objConfigData.FreqTables.FMFreqTable(intFreqIndex).bytCategory(3) <> 0 Then
-            lvwFM.Items.Item(intItemIndex).SubItems.Item(6).Text = g_objConfigData.strCategory(CInt(g_objConfigData.FreqTables.FMFreqTable(intFreqIndex).bytCategory(3)))
+            lvwFM.Items.Item(intItemIndex).SubItems.Item(6).Text = g_objConfigData.strCategory(g_objConfigData.FreqTables.FMFreqTable(intFreqIndex).bytCategory(3))
         Else
             lvwFM.Items.Item(intItemIndex).SubItems.Item(6).Text = ""
         End If
@@ -731,7 +731,7 @@ Partial Public Class fclsMain
         ' Make sure an update is not already in progress.
         If boolFMInUpdate = True Then Exit Sub
 
-        ' Turn updating case control off.
+        ' Mark an update as in progress.
         boolFMInUpdate = True
 
         ' Get the frequency.
@@ -780,7 +780,7 @@ Partial Public Class fclsMain
         ' Enable the controls.
         grpFMInfo.Enabled = Not g_objConfigData.IsReadOnly
 
-        ' Turn updating case control on.
+        ' Mark the update as finished.
         boolFMInUpdate = False
     End Sub
 

@@ -26,9 +26,9 @@ Partial Public Class fclsMain
         If IsNothing(lvwFM.SelectedItems) Then Return
         If lvwFM.SelectedItems.Count = 0 Then Return
 
-        Dim bSet1 As clsConfigData.clsFreqTables.clsFreqTableEntry.Categories
+        Dim bytCategory As clsConfigData.clsFreqTables.clsFreqTableEntry.Categories
 
-        bSet1 = Globals.g_objConfigData.FindCategory(cbxFMInfoCat1.Text)
+        bytCategory = Globals.g_objConfigData.FindCategory(cbxFMInfoCat1.Text)
 
         Dim decFreq As Decimal
         decFreq = lvwFM.SelectedItems.Item(0).Tag
@@ -39,7 +39,7 @@ Partial Public Class fclsMain
         ' does not end up holding both. The status is then recalculated before the display is
         ' refreshed.
         Globals.g_objConfigData.FreqTables.FMFreqTable(intIndex).CategoryRemove(Globals.g_objConfigData.FreqTables.FMFreqTable(intIndex).bytCategory(0))
-        Globals.g_objConfigData.FreqTables.FMFreqTable(intIndex).CategoryAdd(bSet1)
+        Globals.g_objConfigData.FreqTables.FMFreqTable(intIndex).CategoryAdd(bytCategory)
         Globals.g_objConfigData.CategoryStatusUpdate()
 
         FMUpdate(decFreq)
@@ -54,8 +54,8 @@ Partial Public Class fclsMain
         If IsNothing(lvwFM.SelectedItems) Then Return
         If lvwFM.SelectedItems.Count = 0 Then Return
 
-        Dim bSet2 As clsConfigData.clsFreqTables.clsFreqTableEntry.Categories
-        bSet2 = Globals.g_objConfigData.FindCategory(cbxFMInfoCat2.Text)
+        Dim bytCategory As clsConfigData.clsFreqTables.clsFreqTableEntry.Categories
+        bytCategory = Globals.g_objConfigData.FindCategory(cbxFMInfoCat2.Text)
 
         Dim decFreq As Decimal
         decFreq = lvwFM.SelectedItems.Item(0).Tag
@@ -63,7 +63,7 @@ Partial Public Class fclsMain
         Dim intIndex As Integer
         intIndex = (Convert.ToInt32(decFreq * 100) - 8750) \ 5
         Globals.g_objConfigData.FreqTables.FMFreqTable(intIndex).CategoryRemove(Globals.g_objConfigData.FreqTables.FMFreqTable(intIndex).bytCategory(1))
-        Globals.g_objConfigData.FreqTables.FMFreqTable(intIndex).CategoryAdd(bSet2)
+        Globals.g_objConfigData.FreqTables.FMFreqTable(intIndex).CategoryAdd(bytCategory)
         Globals.g_objConfigData.CategoryStatusUpdate()
 
         FMUpdate(decFreq)
@@ -76,8 +76,8 @@ Partial Public Class fclsMain
         If IsNothing(lvwFM.SelectedItems) Then Return
         If lvwFM.SelectedItems.Count = 0 Then Return
 
-        Dim bSet3 As clsConfigData.clsFreqTables.clsFreqTableEntry.Categories
-        bSet3 = Globals.g_objConfigData.FindCategory(cbxFMInfoCat3.Text)
+        Dim bytCategory As clsConfigData.clsFreqTables.clsFreqTableEntry.Categories
+        bytCategory = Globals.g_objConfigData.FindCategory(cbxFMInfoCat3.Text)
 
         Dim decFreq As Decimal
         decFreq = lvwFM.SelectedItems.Item(0).Tag
@@ -85,7 +85,7 @@ Partial Public Class fclsMain
         Dim intIndex As Integer
         intIndex = (Convert.ToInt32(decFreq * 100) - 8750) \ 5
         Globals.g_objConfigData.FreqTables.FMFreqTable(intIndex).CategoryRemove(Globals.g_objConfigData.FreqTables.FMFreqTable(intIndex).bytCategory(2))
-        Globals.g_objConfigData.FreqTables.FMFreqTable(intIndex).CategoryAdd(bSet3)
+        Globals.g_objConfigData.FreqTables.FMFreqTable(intIndex).CategoryAdd(bytCategory)
         Globals.g_objConfigData.CategoryStatusUpdate()
 
         FMUpdate(decFreq)
@@ -98,8 +98,8 @@ Partial Public Class fclsMain
         If IsNothing(lvwFM.SelectedItems) Then Return
         If lvwFM.SelectedItems.Count = 0 Then Return
 
-        Dim bSet4 As clsConfigData.clsFreqTables.clsFreqTableEntry.Categories
-        bSet4 = Globals.g_objConfigData.FindCategory(cbxFMInfoCat4.Text)
+        Dim bytCategory As clsConfigData.clsFreqTables.clsFreqTableEntry.Categories
+        bytCategory = Globals.g_objConfigData.FindCategory(cbxFMInfoCat4.Text)
 
         Dim decFreq As Decimal
         decFreq = lvwFM.SelectedItems.Item(0).Tag
@@ -107,7 +107,7 @@ Partial Public Class fclsMain
         Dim intIndex As Integer
         intIndex = (Convert.ToInt32(decFreq * 100) - 8750) \ 5
         Globals.g_objConfigData.FreqTables.FMFreqTable(intIndex).CategoryRemove(Globals.g_objConfigData.FreqTables.FMFreqTable(intIndex).bytCategory(3))
-        Globals.g_objConfigData.FreqTables.FMFreqTable(intIndex).CategoryAdd(bSet4)
+        Globals.g_objConfigData.FreqTables.FMFreqTable(intIndex).CategoryAdd(bytCategory)
         Globals.g_objConfigData.CategoryStatusUpdate()
 
         FMUpdate(decFreq)
@@ -169,17 +169,17 @@ Partial Public Class fclsMain
         ' Because the test comes after the body, at least one row is always added, even when the
         ' minimum is above the maximum.
         Do
-            Dim lvwTemp As ListViewItem
-            lvwTemp = lvwAM.Items.Add("")
-            lvwTemp.Tag = decFreq
-            lvwTemp.SubItems.Add(CStr(decFreq))
-            lvwTemp.SubItems.Add("")
-            lvwTemp.SubItems.Add("")
-            lvwTemp.SubItems.Add("")
-            lvwTemp.SubItems.Add("")
-            lvwTemp.SubItems.Add("")
+            Dim lviCurItem As ListViewItem
+            lviCurItem = lvwAM.Items.Add("")
+            lviCurItem.Tag = decFreq
+            lviCurItem.SubItems.Add(CStr(decFreq))
+            lviCurItem.SubItems.Add("")
+            lviCurItem.SubItems.Add("")
+            lviCurItem.SubItems.Add("")
+            lviCurItem.SubItems.Add("")
+            lviCurItem.SubItems.Add("")
             AMUpdate(decFreq)
-            If decSelFreq = decFreq Then lvwTemp.Selected = True
+            If decSelFreq = decFreq Then lviCurItem.Selected = True
             decFreq = decFreq + decAMInc
         Loop While decFreq <= decAMMax
         lvwAM.EndUpdate()
@@ -255,15 +255,15 @@ Partial Public Class fclsMain
             ' Only named categories with the display bit set are offered. If an entry's category
             ' fails this test, its combo is left with no selection.
             If Globals.g_objConfigData.strCategory(i) <> "" And (Globals.g_objConfigData.bytCategoryStatus(i) And clsConfigData.CategoryStatus.maskDisplay) <> 0 Then
-                Dim intIndex2 As Integer
-                intIndex2 = cbxAMInfoCat1.Items.Add(Globals.g_objConfigData.strCategory(i))
-                intIndex2 = cbxAMInfoCat2.Items.Add(Globals.g_objConfigData.strCategory(i))
-                intIndex2 = cbxAMInfoCat3.Items.Add(Globals.g_objConfigData.strCategory(i))
-                intIndex2 = cbxAMInfoCat4.Items.Add(Globals.g_objConfigData.strCategory(i))
-                If i = Globals.g_objConfigData.FreqTables.AMFreqTable(intIndex).bytCategory(0) Then cbxAMInfoCat1.SelectedIndex = intIndex2
-                If i = Globals.g_objConfigData.FreqTables.AMFreqTable(intIndex).bytCategory(1) Then cbxAMInfoCat2.SelectedIndex = intIndex2
-                If i = Globals.g_objConfigData.FreqTables.AMFreqTable(intIndex).bytCategory(2) Then cbxAMInfoCat3.SelectedIndex = intIndex2
-                If i = Globals.g_objConfigData.FreqTables.AMFreqTable(intIndex).bytCategory(3) Then cbxAMInfoCat4.SelectedIndex = intIndex2
+                Dim intItemIndex As Integer
+                intItemIndex = cbxAMInfoCat1.Items.Add(Globals.g_objConfigData.strCategory(i))
+                intItemIndex = cbxAMInfoCat2.Items.Add(Globals.g_objConfigData.strCategory(i))
+                intItemIndex = cbxAMInfoCat3.Items.Add(Globals.g_objConfigData.strCategory(i))
+                intItemIndex = cbxAMInfoCat4.Items.Add(Globals.g_objConfigData.strCategory(i))
+                If i = Globals.g_objConfigData.FreqTables.AMFreqTable(intIndex).bytCategory(0) Then cbxAMInfoCat1.SelectedIndex = intItemIndex
+                If i = Globals.g_objConfigData.FreqTables.AMFreqTable(intIndex).bytCategory(1) Then cbxAMInfoCat2.SelectedIndex = intItemIndex
+                If i = Globals.g_objConfigData.FreqTables.AMFreqTable(intIndex).bytCategory(2) Then cbxAMInfoCat3.SelectedIndex = intItemIndex
+                If i = Globals.g_objConfigData.FreqTables.AMFreqTable(intIndex).bytCategory(3) Then cbxAMInfoCat4.SelectedIndex = intItemIndex
             End If
         Next
         ' The group is enabled only after it has been filled, and never in read-only mode.
@@ -302,9 +302,9 @@ Partial Public Class fclsMain
         If IsNothing(lvwAM.SelectedItems) Then Return
         If lvwAM.SelectedItems.Count = 0 Then Return
 
-        Dim bSet1 As clsConfigData.clsFreqTables.clsFreqTableEntry.Categories
+        Dim bytCategory As clsConfigData.clsFreqTables.clsFreqTableEntry.Categories
 
-        bSet1 = Globals.g_objConfigData.FindCategory(cbxAMInfoCat1.Text)
+        bytCategory = Globals.g_objConfigData.FindCategory(cbxAMInfoCat1.Text)
 
         Dim decFreq As Decimal
         decFreq = lvwAM.SelectedItems.Item(0).Tag
@@ -314,7 +314,7 @@ Partial Public Class fclsMain
         ' The category already in slot 0 is removed before the chosen one is added. The status is
         ' then recalculated before the row and the combos are redrawn.
         Globals.g_objConfigData.FreqTables.AMFreqTable(intIndex).CategoryRemove(Globals.g_objConfigData.FreqTables.AMFreqTable(intIndex).bytCategory(0))
-        Globals.g_objConfigData.FreqTables.AMFreqTable(intIndex).CategoryAdd(bSet1)
+        Globals.g_objConfigData.FreqTables.AMFreqTable(intIndex).CategoryAdd(bytCategory)
         Globals.g_objConfigData.CategoryStatusUpdate()
 
         AMUpdate(decFreq)
@@ -327,8 +327,8 @@ Partial Public Class fclsMain
         If IsNothing(lvwAM.SelectedItems) Then Return
         If lvwAM.SelectedItems.Count = 0 Then Return
 
-        Dim bSet2 As clsConfigData.clsFreqTables.clsFreqTableEntry.Categories
-        bSet2 = Globals.g_objConfigData.FindCategory(cbxAMInfoCat2.Text)
+        Dim bytCategory As clsConfigData.clsFreqTables.clsFreqTableEntry.Categories
+        bytCategory = Globals.g_objConfigData.FindCategory(cbxAMInfoCat2.Text)
 
         Dim decFreq As Decimal
         decFreq = lvwAM.SelectedItems.Item(0).Tag
@@ -336,7 +336,7 @@ Partial Public Class fclsMain
         Dim intIndex As Integer
         intIndex = decFreq - 522
         Globals.g_objConfigData.FreqTables.AMFreqTable(intIndex).CategoryRemove(Globals.g_objConfigData.FreqTables.AMFreqTable(intIndex).bytCategory(1))
-        Globals.g_objConfigData.FreqTables.AMFreqTable(intIndex).CategoryAdd(bSet2)
+        Globals.g_objConfigData.FreqTables.AMFreqTable(intIndex).CategoryAdd(bytCategory)
         Globals.g_objConfigData.CategoryStatusUpdate()
 
         AMUpdate(decFreq)
@@ -349,8 +349,8 @@ Partial Public Class fclsMain
         If IsNothing(lvwAM.SelectedItems) Then Return
         If lvwAM.SelectedItems.Count = 0 Then Return
 
-        Dim bSet3 As clsConfigData.clsFreqTables.clsFreqTableEntry.Categories
-        bSet3 = Globals.g_objConfigData.FindCategory(cbxAMInfoCat3.Text)
+        Dim bytCategory As clsConfigData.clsFreqTables.clsFreqTableEntry.Categories
+        bytCategory = Globals.g_objConfigData.FindCategory(cbxAMInfoCat3.Text)
 
         Dim decFreq As Decimal
         decFreq = lvwAM.SelectedItems.Item(0).Tag
@@ -358,7 +358,7 @@ Partial Public Class fclsMain
         Dim intIndex As Integer
         intIndex = decFreq - 522
         Globals.g_objConfigData.FreqTables.AMFreqTable(intIndex).CategoryRemove(Globals.g_objConfigData.FreqTables.AMFreqTable(intIndex).bytCategory(2))
-        Globals.g_objConfigData.FreqTables.AMFreqTable(intIndex).CategoryAdd(bSet3)
+        Globals.g_objConfigData.FreqTables.AMFreqTable(intIndex).CategoryAdd(bytCategory)
         Globals.g_objConfigData.CategoryStatusUpdate()
 
         AMUpdate(decFreq)
@@ -371,8 +371,8 @@ Partial Public Class fclsMain
         If IsNothing(lvwAM.SelectedItems) Then Return
         If lvwAM.SelectedItems.Count = 0 Then Return
 
-        Dim bSet4 As clsConfigData.clsFreqTables.clsFreqTableEntry.Categories
-        bSet4 = Globals.g_objConfigData.FindCategory(cbxAMInfoCat4.Text)
+        Dim bytCategory As clsConfigData.clsFreqTables.clsFreqTableEntry.Categories
+        bytCategory = Globals.g_objConfigData.FindCategory(cbxAMInfoCat4.Text)
 
         Dim decFreq As Decimal
         decFreq = lvwAM.SelectedItems.Item(0).Tag
@@ -380,7 +380,7 @@ Partial Public Class fclsMain
         Dim intIndex As Integer
         intIndex = decFreq - 522
         Globals.g_objConfigData.FreqTables.AMFreqTable(intIndex).CategoryRemove(Globals.g_objConfigData.FreqTables.AMFreqTable(intIndex).bytCategory(3))
-        Globals.g_objConfigData.FreqTables.AMFreqTable(intIndex).CategoryAdd(bSet4)
+        Globals.g_objConfigData.FreqTables.AMFreqTable(intIndex).CategoryAdd(bytCategory)
         Globals.g_objConfigData.CategoryStatusUpdate()
 
         AMUpdate(decFreq)
@@ -447,18 +447,18 @@ Partial Public Class fclsMain
         lvwXMPresets.Items.Clear()
 
         Dim iBank As Integer
-        For iBank = 0 To 9
+        For iBank = 0 To cg_intPresetBanks - 1
             ' A bank with an empty name is an unused slot and gets no rows. Each bank in use
             ' always gets exactly 10 rows.
             If g_objConfigData.strPresetBankXM(iBank) <> "" Then
                 Dim iPreset As Integer
-                For iPreset = 0 To 9
+                For iPreset = 0 To cg_intPresetsPerBank - 1
                     Dim lvi As ListViewItem
                     lvi = lvwXMPresets.Items.Add("")
                     ' Tag packs (bank * 10 + preset) * 256, which leaves the low 8 bits free for a
                     ' SID below 256. Readers recover the preset as (Tag \ 256) Mod 10 and the bank
                     ' as (Tag \ 256) \ 10.
-                    lvi.Tag = ((iBank * 10) + iPreset) * 256
+                    lvi.Tag = ((iBank * cg_intPresetsPerBank) + iPreset) * 256
                     lvi.SubItems.Add("")
                     lvi.SubItems.Add("")
                     lvi.SubItems.Add("")
@@ -477,7 +477,7 @@ Partial Public Class fclsMain
     'Updates a specific XM Preset item (row)
     Private Sub XMPresetItemUpdate(ByVal iBank As Integer, ByVal iPreset As Integer)
         Dim iTag As Integer
-        iTag = ((iBank * 10) + iPreset) * 256
+        iTag = ((iBank * cg_intPresetsPerBank) + iPreset) * 256
 
         Dim lvi As ListViewItem
         For Each lvi In lvwXMPresets.Items
@@ -498,7 +498,7 @@ Partial Public Class fclsMain
                     Next
                     If IsSomething(XMChannel) AndAlso XMChannel.bytSid = g_objConfigData.PresetXM(iBank, iPreset).bytSID Then
                         lvi.SubItems(2).Text = XMChannel.strName
-                        lvi.SubItems(3).Text = CInt(XMChannel.bytChannelNumber)
+                        lvi.SubItems(3).Text = XMChannel.bytChannelNumber
                     End If
                     If g_objConfigData.PresetXM(iBank, iPreset).boolMono Then
                         lvi.SubItems(4).Text = "Yes"
@@ -508,7 +508,7 @@ Partial Public Class fclsMain
                     lvi.SubItems(5).Text = g_objConfigData.PresetXM(iBank, iPreset).intVolume.ToString("+#0 dB;-#0 dB;0 dB")
                     ' Storing the SID in the low bits lets the row carry its channel without
                     ' another lookup.
-                    lvi.Tag = iTag + CInt(g_objConfigData.PresetXM(iBank, iPreset).bytSID)
+                    lvi.Tag = iTag + g_objConfigData.PresetXM(iBank, iPreset).bytSID
                 Else
                     lvi.SubItems(2).Text = ""
                     lvi.SubItems(3).Text = ""
@@ -538,8 +538,8 @@ Partial Public Class fclsMain
         m_intInUpdate += 1
 
         'get current index into preset table
-        Dim iPreset As Integer = (CInt(lvwXMPresets.SelectedItems.Item(0).Tag) \ 256) Mod 10
-        Dim iBank As Integer = (CInt(lvwXMPresets.SelectedItems.Item(0).Tag) \ 256) \ 10
+        Dim iPreset As Integer = (CInt(lvwXMPresets.SelectedItems.Item(0).Tag) \ 256) Mod cg_intPresetsPerBank
+        Dim iBank As Integer = (CInt(lvwXMPresets.SelectedItems.Item(0).Tag) \ 256) \ cg_intPresetsPerBank
 
         ' The controls that only make sense for a defined preset follow m_boolXMPresetDefined. The
         ' caller must set that flag before calling this routine.
@@ -588,8 +588,8 @@ Partial Public Class fclsMain
             btnXMPresetBankAdd.Enabled = g_objConfigData.boolCanAddBankXM And Not g_objConfigData.IsReadOnly
         Else
             'get current bank/preset
-            Dim iPreset As Integer = (CInt(lvwXMPresets.SelectedItems.Item(0).Tag) \ 256) Mod 10
-            Dim iBank As Integer = (CInt(lvwXMPresets.SelectedItems.Item(0).Tag) \ 256) \ 10
+            Dim iPreset As Integer = (CInt(lvwXMPresets.SelectedItems.Item(0).Tag) \ 256) Mod cg_intPresetsPerBank
+            Dim iBank As Integer = (CInt(lvwXMPresets.SelectedItems.Item(0).Tag) \ 256) \ cg_intPresetsPerBank
 
             ' Bank 0 cannot be erased.
             btnXMPresetBankErase.Enabled = (iBank <> 0 And Not g_objConfigData.IsReadOnly)
@@ -620,7 +620,7 @@ Partial Public Class fclsMain
                 'Find first available slot.
                 Dim i As Integer
                 ' The new bank takes the lowest-numbered free slot.
-                For i = 0 To 9
+                For i = 0 To cg_intPresetBanks - 1
                     If g_objConfigData.strPresetBankXM(i) = "" Then
                         Exit For
                     End If

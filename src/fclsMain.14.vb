@@ -3,14 +3,6 @@ Imports System.IO
 Partial Public Class fclsMain
     Inherits System.Windows.Forms.Form
 
-#Region " Windows Form Designer generated code "
-
-#End Region
-
-#Region " Private Data "
-
-#End Region
-
 #Region " Event Handlers "
 
 #Region " XM Presets Page "
@@ -29,10 +21,10 @@ Partial Public Class fclsMain
             ' The list item Tag packs the position as (bank * 10 + preset) * 256 plus a low byte
             ' that neither index uses. \ binds tighter than Mod, so this is (Tag \ 256) Mod 10.
             ' For example, Tag 6200 gives 6200 \ 256 = 24, so preset 4 and bank 2.
-            intPreset = CInt(lvwXMPresets.SelectedItems.Item(0).Tag) \ 256 Mod 10
+            intPreset = CInt(lvwXMPresets.SelectedItems.Item(0).Tag) \ 256 Mod cg_intPresetsPerBank
             ' Same decoding: (Tag \ 256) \ 10 is the bank, so Tag 6200 gives bank 2. Both lines
             ' must change together with whatever builds the Tag.
-            intBank = CInt(lvwXMPresets.SelectedItems.Item(0).Tag) \ 256 \ 10
+            intBank = CInt(lvwXMPresets.SelectedItems.Item(0).Tag) \ 256 \ cg_intPresetsPerBank
 
             Dim frm As New fclsPromptString
             frm.Text = "Rename Preset Bank"
@@ -60,7 +52,7 @@ Partial Public Class fclsMain
                 Return
             End If
 
-            intBank = CInt(lvwXMPresets.SelectedItems.Item(0).Tag) \ 256 \ 10
+            intBank = CInt(lvwXMPresets.SelectedItems.Item(0).Tag) \ 256 \ cg_intPresetsPerBank
             ' Bank 0 cannot be erased, and the button does nothing for it.
             If intBank = 0 Then
                 Return
@@ -70,7 +62,7 @@ Partial Public Class fclsMain
                 ' Erasing clears the bank name and replaces all ten presets with new default
                 ' objects. The selection then moves to bank 0, preset 0.
                 g_objConfigData.strPresetBankXM(intBank) = ""
-                For intPreset = 0 To 9
+                For intPreset = 0 To cg_intPresetsPerBank - 1
                     g_objConfigData.PresetXM(intBank, intPreset) = New clsConfigData.clsPresetXM
                 Next intPreset
                 SetModified()
@@ -91,8 +83,8 @@ Partial Public Class fclsMain
                 Return
             End If
 
-            intPreset = CInt(lvwXMPresets.SelectedItems.Item(0).Tag) \ 256 Mod 10
-            intBank = CInt(lvwXMPresets.SelectedItems.Item(0).Tag) \ 256 \ 10
+            intPreset = CInt(lvwXMPresets.SelectedItems.Item(0).Tag) \ 256 Mod cg_intPresetsPerBank
+            intBank = CInt(lvwXMPresets.SelectedItems.Item(0).Tag) \ 256 \ cg_intPresetsPerBank
             ' Index 0 of the name combo is the "no channel" entry. Index n maps to
             ' g_listXMChannels(n - 1), so index 3 is the fourth channel.
             If cboXMPresetInfoName.SelectedIndex <> 0 Then
@@ -131,8 +123,8 @@ Partial Public Class fclsMain
                 Return
             End If
 
-            intPreset = CInt(lvwXMPresets.SelectedItems.Item(0).Tag) \ 256 Mod 10
-            intBank = CInt(lvwXMPresets.SelectedItems.Item(0).Tag) \ 256 \ 10
+            intPreset = CInt(lvwXMPresets.SelectedItems.Item(0).Tag) \ 256 Mod cg_intPresetsPerBank
+            intBank = CInt(lvwXMPresets.SelectedItems.Item(0).Tag) \ 256 \ cg_intPresetsPerBank
             ' The mono setting is stored at once, and the list row is redrawn to match.
             g_objConfigData.PresetXM(intBank, intPreset).boolMono = chkXMPresetInfoMono.Checked
             XMPresetInfoUpdate(False)
@@ -150,8 +142,8 @@ Partial Public Class fclsMain
                 Return
             End If
 
-            intPreset = CInt(lvwXMPresets.SelectedItems.Item(0).Tag) \ 256 Mod 10
-            intBank = CInt(lvwXMPresets.SelectedItems.Item(0).Tag) \ 256 \ 10
+            intPreset = CInt(lvwXMPresets.SelectedItems.Item(0).Tag) \ 256 Mod cg_intPresetsPerBank
+            intBank = CInt(lvwXMPresets.SelectedItems.Item(0).Tag) \ 256 \ cg_intPresetsPerBank
             g_objConfigData.PresetXM(intBank, intPreset).intVolume = tbcXMPresetInfoLevel.Value
             ' The format puts a sign on non-zero values: 3 gives "+3 dB", -5 gives "-5 dB" and 0
             ' gives "0 dB".
@@ -171,8 +163,8 @@ Partial Public Class fclsMain
                 Return
             End If
 
-            intPreset = CInt(lvwXMPresets.SelectedItems.Item(0).Tag) \ 256 Mod 10
-            intBank = CInt(lvwXMPresets.SelectedItems.Item(0).Tag) \ 256 \ 10
+            intPreset = CInt(lvwXMPresets.SelectedItems.Item(0).Tag) \ 256 Mod cg_intPresetsPerBank
+            intBank = CInt(lvwXMPresets.SelectedItems.Item(0).Tag) \ 256 \ cg_intPresetsPerBank
             ' The preset is replaced by a fresh default object rather than cleared field by field.
             g_objConfigData.PresetXM(intBank, intPreset) = New clsConfigData.clsPresetXM
             m_boolXMPresetDefined = False
@@ -224,41 +216,41 @@ Partial Public Class fclsMain
             End If
         End If
 
-        Dim frm As New clsTunerBoard(eTuner)
+        Dim tbdTuner As New clsTunerBoard(eTuner)
         frmUpdateTuner.Show()
 
-        Dim results() As String = Nothing
-        Dim fResult As Boolean = frm.Open()
+        Dim strChannels() As String = Nothing
+        Dim boolSuccess As Boolean = tbdTuner.Open()
 
         ' A successful Open is not enough. Boards that cannot supply an XM list are turned away
         ' here. Each branch closes both the progress form and the board before leaving.
-        If fResult And (frm.BoardType = Globals.Boards.FM Or frm.BoardType = Globals.Boards.XM) Then
+        If boolSuccess And (tbdTuner.BoardType = Globals.Boards.FM Or tbdTuner.BoardType = Globals.Boards.XM) Then
             frmUpdateTuner.Close()
-            frm.Close()
+            tbdTuner.Close()
             MessageBox.Show("A NV-T2xx tuner has been detected." + vbCrLf + vbCrLf + "Please exit the Tuner Configurator and run the T2 Configurator.", "Tuner Version Error", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Exit Sub
-        ElseIf fResult And (frm.BoardType = Globals.Boards.FMG_Retro Or frm.BoardType = Globals.Boards.XMG_Retro) Then
+        ElseIf boolSuccess And (tbdTuner.BoardType = Globals.Boards.FMG_Retro Or tbdTuner.BoardType = Globals.Boards.XMG_Retro) Then
             frmUpdateTuner.Close()
-            frm.Close()
+            tbdTuner.Close()
             MessageBox.Show("A NV-T2xxG tuner which is configured to run in NV-T2xx compatibility mode has been detected." + vbCrLf + vbCrLf +
                 "If the tuner is to be used with a NV-I8D Concerto, please run the T2 Configurator software instead of the T2G Configurator software." + vbCrLf + vbCrLf +
                 "If you wish to convert the tuner to T2G operations for use with a NV-I8G Grand Concerto or for stand-alone operation, please exit the T2G Configurator and run the T2G Conversion software found on the T2G Installation CD.",
                 "Tuner Version Error", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Exit Sub
-        ElseIf fResult And (frm.BoardType = Globals.Boards.FMG) Then
+        ElseIf boolSuccess And (tbdTuner.BoardType = Globals.Boards.FMG) Then
             frmUpdateTuner.Close()
             MessageBox.Show("Selected tuner is not a XM tuner.", "Error communicating with Tuner", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-            frm.Close()
+            tbdTuner.Close()
             Exit Sub
         End If
 
         ' Status and progress are hooked up only after the board type checks pass.
-        frm.SetStatusControl(frmUpdateTuner.lvwStatus)
-        frm.SetProgressBar(frmUpdateTuner.progStatus)
+        tbdTuner.SetStatusControl(frmUpdateTuner.lvwStatus)
+        tbdTuner.SetProgressBar(frmUpdateTuner.progStatus)
 
-        ReDim results(0)
+        ReDim strChannels(0)
 
-        If frm.RetrieveXMChannelList(results) Then
+        If tbdTuner.RetrieveXMChannelList(strChannels) Then
 
             strMesg = Globals.cg_strXMChannelList
             QualifyFileName(strMesg, g_intFileType.XMChannelList)
@@ -268,7 +260,7 @@ Partial Public Class fclsMain
             sw = New StreamWriter(fs)
             ' strMesg is reused as the loop variable, since the path is no longer needed once the
             ' stream is open. Each result string becomes one line.
-            For Each strMesg In results
+            For Each strMesg In strChannels
                 sw.WriteLine(strMesg)
             Next strMesg
             sw.Close()
@@ -281,14 +273,14 @@ Partial Public Class fclsMain
         End If
         ' The progress form and the board are closed whether or not retrieval succeeded.
         frmUpdateTuner.Close()
-        frm.Close()
+        tbdTuner.Close()
     End Sub
 #End Region
 
 #Region " Printing "
 
     Private Sub pd_PrintPage(ByVal sender As Object, ByVal ev As System.Drawing.Printing.PrintPageEventArgs)
-        'Button Clicked (handler plugged into the PrintPage event)
+        'PrintPage handler (added in mnuFilePrint_Click)
         ' - ev.MarginBounds holds the printable area.
         ' - ev.Graphics is used to render the content.
         ' - After each element is rendered, increase the top of the printable
@@ -600,7 +592,7 @@ Partial Public Class fclsMain
 
                 ' The field itself is the loop counter. When a bank does not fit, Exit For leaves
                 ' it on that bank, and the next page resumes there.
-                For m_intPrintBank = m_intPrintBank To 9
+                For m_intPrintBank = m_intPrintBank To cg_intPresetBanks - 1
                     ' Banks with an empty name are skipped entirely, so they never appear on paper
                     ' even if they hold presets.
                     If g_objConfigData.strPresetBankFM(m_intPrintBank) <> "" Then
@@ -608,7 +600,7 @@ Partial Public Class fclsMain
                         If topMargin + 10 * fontHeader.GetHeight(ev.Graphics) >= ev.MarginBounds.Bottom Then
                             Exit For
                         End If
-                        For intPreset = 0 To 9
+                        For intPreset = 0 To cg_intPresetsPerBank - 1
                             ' The fixed widths line up under the column header only because
                             ' fontMain is monospaced. These are a 16-character bank name, a
                             ' 16-character preset name and a six-character frequency.
@@ -644,7 +636,7 @@ Partial Public Class fclsMain
                                 If g_boolAdvancedView Then
                                     ' bytHighCut is used as an index into the High-Cut combo's
                                     ' items, so its value must stay within that list.
-                                    strMessage &= " " & CStr(Me.cbxPresetInfoHighCut.Items(CByte(g_objConfigData.PresetFM(m_intPrintBank, intPreset).bytHighCut))).PadRight(8)
+                                    strMessage &= " " & CStr(Me.cbxPresetInfoHighCut.Items(g_objConfigData.PresetFM(m_intPrintBank, intPreset).bytHighCut)).PadRight(8)
                                     strMessage &= " " & g_objConfigData.PresetFM(m_intPrintBank, intPreset).intVolume.ToString("+#0 dB;-#0 dB;0 dB")
                                 End If
                             End If
@@ -689,13 +681,11 @@ Partial Public Class fclsMain
 
     Private Sub mnuFileSaveAs_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFileSaveAs.Click
         Dim strFilename As String
-        Dim strFolder As String
 
         ' "*" is qualified only to find the default configuration folder for the dialog.
         strFilename = "*"
         QualifyFileName(strFilename, g_intFileType.Config)
-        strFolder = System.IO.Path.GetDirectoryName(strFilename)
-        dlgSaveFileConfig.InitialDirectory = strFolder
+        dlgSaveFileConfig.InitialDirectory = System.IO.Path.GetDirectoryName(strFilename)
         If dlgSaveFileConfig.ShowDialog(Me) <> Windows.Forms.DialogResult.Cancel Then
             strFilename = dlgSaveFileConfig.FileName
             ' The chosen name goes through QualifyFileName again before saving, so it follows the
@@ -776,8 +766,8 @@ Partial Public Class fclsMain
 #Region " Help Menu "
 
     Private Sub mnuHelpUpdateInformation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHelpUpdateInformation.Click
-        Dim frmDLLUpdate As New fclsUpdate
-        frmDLLUpdate.ShowDialog(Me)
+        Dim frmUpdateInfo As New fclsUpdate
+        frmUpdateInfo.ShowDialog(Me)
     End Sub
 
     Private Sub mnuHelpAbout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHelpAbout.Click

@@ -8,10 +8,6 @@ Imports System.Windows.Forms
 Partial Public Class fclsMain
 	Inherits System.Windows.Forms.Form
 
-#Region " Control Declarations "
-
-#End Region
-
 #Region " Events "
 
 	''' <summary>
@@ -502,10 +498,6 @@ Partial Public Class fclsMain
         ' order.
         tclMain.SelectedIndex = 1
 	End Sub
-
-#End Region
-
-#Region " Variables "
 
 #End Region
 
