@@ -612,7 +612,7 @@ Public Class clsConfigData
     Private Shared Function ReadFirmware(ByVal strFilespec As String, ByRef intVersion As Integer) As Byte()
         intVersion = 0
         If strFilespec = "" Then Return New Byte() {}
-        QualifyFileName(strFilespec, g_intFileType.Firmware)
+        QualifyFileName(strFilespec, FileTypes.Firmware)
         Dim strDirectory As String = Path.GetDirectoryName(strFilespec)
         If Not Directory.Exists(strDirectory) Then Return New Byte() {}
         Dim astrFiles As String() = Directory.GetFiles(strDirectory, Path.GetFileName(strFilespec))
@@ -685,7 +685,7 @@ Public Class clsConfigData
         Try
             If strFileName IsNot Nothing Then
                 If strFileName.Trim() = "" Then Exit Sub
-                QualifyFileName(strFileName, g_intFileType.Config)
+                QualifyFileName(strFileName, FileTypes.Config)
                 If strFileName <> m_strFileName Then
                     m_strFileName = strFileName
                     m_boolReadOnly = File.Exists(strFileName) AndAlso (File.GetAttributes(strFileName) And FileAttributes.ReadOnly) <> 0
@@ -792,7 +792,7 @@ Public Class clsConfigData
             .intAuxGain = GetLevel(abyt, i, -6, 12) : .intOutputLevel = GetLevel(abyt, i, -6, 12)
             .intBalance = GetLevel(abyt, i, -12, 12)
             .intBassEQ = GetLevel(abyt, i, -6, 6) : .intTrebleEQ = GetLevel(abyt, i, -6, 6)
-            .bytBrightLevel = GetByte(abyt, i, 0, 6)
+            .bytBrightLevel = GetByte(abyt, i, BrightLevels.Min, BrightLevels.Max)
             .boolDisableAntennaCheck = GetBool(abyt, i) : .boolDisableAM = GetBool(abyt, i) : .boolDisableWX = GetBool(abyt, i)
             .boolFineTuningEnabled = GetBool(abyt, i) : .boolDisableNoiseBlanking = GetBool(abyt, i)
             .bytSeekThresholdFM = GetByte(abyt, i, 1, 5) : .bytSeekThresholdAM = GetByte(abyt, i, 1, 5)
@@ -826,7 +826,7 @@ Public Class clsConfigData
         i = c_intOffsetCategories
         For c As Integer = 0 To 255
             strCategory(c) = GetString(abyt, i, c_intNameLength)
-            bytCategoryStatus(c) = abyt(c_intOffsetCategoryStatus + c) And CByte(CategoryStatus.UsedButNoDisplay Or CategoryStatus.maskDisplay)
+            bytCategoryStatus(c) = abyt(c_intOffsetCategoryStatus + c) And (CategoryStatus.UsedButNoDisplay Or CategoryStatus.maskDisplay)
         Next
 
         i = c_intOffsetFMFreqTable
@@ -876,7 +876,7 @@ Public Class clsConfigData
         With ConfigXM
             .bytSource(0) = GetByte(abyt, i) : .bytSource(1) = GetByte(abyt, i)
             .boolAutoOn = GetBool(abyt, i) : .boolAuxEnabled = GetBool(abyt, i) : .boolDisableAntennaCheck = GetBool(abyt, i)
-            .bytBrightLevel = GetByte(abyt, i, 0, 6)
+            .bytBrightLevel = GetByte(abyt, i, BrightLevels.Min, BrightLevels.Max)
             .intAuxGain = GetLevel(abyt, i, -6, 12) : .intBalance = GetLevel(abyt, i, -12, 12)
             .intBassEQ = GetLevel(abyt, i, -6, 6)
             .intOutputLevel = GetLevel(abyt, i, -6, 12) : .intTrebleEQ = GetLevel(abyt, i, -6, 6)
@@ -942,7 +942,7 @@ Public Class clsConfigData
         Dim i As Integer = c_intOffsetConfig
         With ConfigX
             .bytSource(0) = GetByte(abyt, i) : .bytSource(1) = GetByte(abyt, i)
-            .boolAutoOn = GetBool(abyt, i) : .bytBrightLevel = GetByte(abyt, i, 0, 6) : .bytAntennaCheck = GetByte(abyt, i, 0, 2)
+            .boolAutoOn = GetBool(abyt, i) : .bytBrightLevel = GetByte(abyt, i, BrightLevels.Min, BrightLevels.Max) : .bytAntennaCheck = GetByte(abyt, i, 0, 2)
             .boolDisableAM = GetBool(abyt, i) : .boolDisableFM = GetBool(abyt, i)
             .boolDisableSIR(0) = GetBool(abyt, i) : .boolDisableSIR(1) = GetBool(abyt, i)
             .boolFineTuningEnabled = GetBool(abyt, i)

@@ -288,7 +288,7 @@ Partial Public Class fclsMain
                 If tbdTuner.RetrieveSiriusChannelList(strChannels) Then
                     ' The file transfer was successful.
                     strFileName = cg_strSiriusChannelList
-                    QualifyFileName(strFileName, g_intFileType.SiriusChannelList)
+                    QualifyFileName(strFileName, FileTypes.SiriusChannelList)
                     ' FileMode.Create overwrites any earlier list. The file is written only after
                     ' a successful retrieval, so a failed one leaves the old list in place.
                     filUserFile = New FileStream(strFileName, FileMode.Create, FileAccess.Write)
@@ -348,7 +348,7 @@ Partial Public Class fclsMain
                 If tbdTuner.RetrieveDABChannelList(strChannels) Then
                     ' The file transfer was successful.
                     strFileName = cg_strDABChannelList
-                    QualifyFileName(strFileName, g_intFileType.DABChannelList)
+                    QualifyFileName(strFileName, FileTypes.DABChannelList)
                     ' FileMode.Create overwrites any earlier list. The file is written only after
                     ' a successful retrieval, so a failed one leaves the old list in place.
                     filUserFile = New FileStream(strFileName, FileMode.Create, FileAccess.Write)

@@ -253,7 +253,7 @@ Partial Public Class fclsMain
         If tbdTuner.RetrieveXMChannelList(strChannels) Then
 
             strMesg = Globals.cg_strXMChannelList
-            QualifyFileName(strMesg, g_intFileType.XMChannelList)
+            QualifyFileName(strMesg, FileTypes.XMChannelList)
             ' FileMode.Create truncates any existing channel list file, so the previous list is
             ' replaced rather than appended to.
             fs = New FileStream(strMesg, FileMode.Create, FileAccess.Write)
@@ -684,13 +684,13 @@ Partial Public Class fclsMain
 
         ' "*" is qualified only to find the default configuration folder for the dialog.
         strFilename = "*"
-        QualifyFileName(strFilename, g_intFileType.Config)
+        QualifyFileName(strFilename, FileTypes.Config)
         dlgSaveFileConfig.InitialDirectory = System.IO.Path.GetDirectoryName(strFilename)
         If dlgSaveFileConfig.ShowDialog(Me) <> Windows.Forms.DialogResult.Cancel Then
             strFilename = dlgSaveFileConfig.FileName
             ' The chosen name goes through QualifyFileName again before saving, so it follows the
             ' same rules as the default name.
-            QualifyFileName(strFilename, g_intFileType.Config)
+            QualifyFileName(strFilename, FileTypes.Config)
             g_objConfigData.Save(strFilename)
             ' The file just written is reopened before the title is refreshed.
             g_objConfigData.Open(strFilename)

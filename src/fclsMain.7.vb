@@ -187,7 +187,7 @@ Partial Public Class fclsMain
 
             ' "*" is qualified only to derive the default configuration directory for the dialog.
             strFileName = "*"
-            QualifyFileName(strFileName, g_intFileType.Config)
+            QualifyFileName(strFileName, FileTypes.Config)
 
             dlgOpenFileConfig.InitialDirectory = Path.GetDirectoryName( _
                 strFileName)
@@ -198,7 +198,7 @@ Partial Public Class fclsMain
             End If
             strFileName = dlgOpenFileConfig.FileName
         End If
-        QualifyFileName(strFileName, g_intFileType.Config)
+        QualifyFileName(strFileName, FileTypes.Config)
 
         ' The previous configuration is replaced before Open. On failure it is cleared rather than
         ' left half-loaded.

@@ -20,7 +20,7 @@ Public Class fclsSplash
         ' The version renders as "1.14"; the "00" format pads the minor part, so 5 would show as
         ' "1.05".
         lblTransparentCopyright1.Text = "NorlaNor Tuner Configurator" & vbCrLf & vbCrLf & _
-            "Version " & 1.ToString("#0") & "." & 14.ToString("00") & vbCrLf & _
+            "Version " & cg_intVersionMajor.ToString("#0") & "." & cg_intVersionMinor.ToString("00") & vbCrLf & _
             "Copyright 2008" & vbCrLf & vbCrLf & _
             "Example Audio Company" & vbCrLf & _
             "100 Sample Street" & vbCrLf & _
@@ -89,8 +89,8 @@ Public Class fclsSplash
             End If
 
             objTunerBoardB = New clsTunerBoard(clsTunerBoard.Tuners.B)
-            ' Tuner B is probed only when tuner A did not open or reported a board type of 5 or
-            ' less.
+            ' Tuner B is probed only when tuner A did not open or reported an old board type (up to
+            ' Boards.LAST_OLD).
             If (Not objTunerBoard.Opened) OrElse (objTunerBoard.BoardType <= Boards.LAST_OLD) Then
                 If objTunerBoardB.Open Then
                     ' Adds the header only when tuner A produced none, so it appears once.

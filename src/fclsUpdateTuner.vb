@@ -15,7 +15,7 @@ Public Class fclsUpdateTuner
         InitializeComponent()
 
         '
-        'Make sure this stays on top of the parent window
+        'Keep this window above all other windows
         '
         Me.TopMost = True
 

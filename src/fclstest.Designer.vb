@@ -37,7 +37,7 @@ Partial Class fclsTest
     Friend WithEvents gbx5 As System.Windows.Forms.GroupBox
     Friend WithEvents lblFMHigh As System.Windows.Forms.Label
     Friend WithEvents gbx4 As System.Windows.Forms.GroupBox
-    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents gbxOtherControls As System.Windows.Forms.GroupBox
     Friend WithEvents lblGetTestStatus As System.Windows.Forms.Label
     Friend WithEvents btnFFWUP As System.Windows.Forms.Button
     Friend WithEvents chkTunerAOnly As System.Windows.Forms.CheckBox
@@ -64,7 +64,7 @@ Partial Class fclsTest
         Me.lblFMHigh = New System.Windows.Forms.Label
         Me.gbx4 = New System.Windows.Forms.GroupBox
         Me.gbx5 = New System.Windows.Forms.GroupBox
-        Me.GroupBox2 = New System.Windows.Forms.GroupBox
+        Me.gbxOtherControls = New System.Windows.Forms.GroupBox
         Me.btnFFWUP = New System.Windows.Forms.Button
         Me.chkTunerAOnly = New System.Windows.Forms.CheckBox
         Me.gbx1.SuspendLayout()
@@ -72,7 +72,7 @@ Partial Class fclsTest
         Me.gbx3.SuspendLayout()
         Me.gbx4.SuspendLayout()
         Me.gbx5.SuspendLayout()
-        Me.GroupBox2.SuspendLayout()
+        Me.gbxOtherControls.SuspendLayout()
         Me.SuspendLayout()
         '
         'rtbLog
@@ -262,18 +262,18 @@ Partial Class fclsTest
         Me.gbx5.TabStop = False
         Me.gbx5.Text = "Step 5"
         '
-        'GroupBox2
+        'gbxOtherControls
         '
-        Me.GroupBox2.Controls.Add(Me.btnFFWUP)
-        Me.GroupBox2.Controls.Add(Me.btnOn)
-        Me.GroupBox2.Controls.Add(Me.btnOff)
-        Me.GroupBox2.Controls.Add(Me.btnReboot)
-        Me.GroupBox2.Location = New System.Drawing.Point(648, 8)
-        Me.GroupBox2.Name = "GroupBox2"
-        Me.GroupBox2.Size = New System.Drawing.Size(112, 120)
-        Me.GroupBox2.TabIndex = 19
-        Me.GroupBox2.TabStop = False
-        Me.GroupBox2.Text = "Other Controls"
+        Me.gbxOtherControls.Controls.Add(Me.btnFFWUP)
+        Me.gbxOtherControls.Controls.Add(Me.btnOn)
+        Me.gbxOtherControls.Controls.Add(Me.btnOff)
+        Me.gbxOtherControls.Controls.Add(Me.btnReboot)
+        Me.gbxOtherControls.Location = New System.Drawing.Point(648, 8)
+        Me.gbxOtherControls.Name = "gbxOtherControls"
+        Me.gbxOtherControls.Size = New System.Drawing.Size(112, 120)
+        Me.gbxOtherControls.TabIndex = 19
+        Me.gbxOtherControls.TabStop = False
+        Me.gbxOtherControls.Text = "Other Controls"
         '
         'btnFFWUP
         '
@@ -295,7 +295,7 @@ Partial Class fclsTest
         Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
         Me.ClientSize = New System.Drawing.Size(768, 570)
         Me.Controls.Add(Me.chkTunerAOnly)
-        Me.Controls.Add(Me.GroupBox2)
+        Me.Controls.Add(Me.gbxOtherControls)
         Me.Controls.Add(Me.gbx5)
         Me.Controls.Add(Me.gbx4)
         Me.Controls.Add(Me.gbx3)
@@ -315,7 +315,7 @@ Partial Class fclsTest
         Me.gbx3.ResumeLayout(False)
         Me.gbx4.ResumeLayout(False)
         Me.gbx5.ResumeLayout(False)
-        Me.GroupBox2.ResumeLayout(False)
+        Me.gbxOtherControls.ResumeLayout(False)
         Me.ResumeLayout(False)
 
     End Sub

@@ -12,7 +12,7 @@ Public Class fclsTest
     End Sub
 
     Private Sub fclsTest_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        'Add a handler to the RTB for the log messages.
+        ' Send log messages to rtbLog.
         clsExternalComm.SetLog(rtbLog)
 
 
@@ -126,10 +126,10 @@ Public Class fclsTest
                 If objTunerBoard.Open() Then
                     ' Each tuner gets its own status form, which shows progress and is closed
                     ' after its transfer.
-                    Dim fForm As New fclsUpdateTuner
-                    fForm.Show()
-                    objTunerBoard.SetStatusControl(fForm.lvwStatus)
-                    objTunerBoard.SetProgressBar(fForm.progStatus)
+                    Dim frmUpdateTuner As New fclsUpdateTuner
+                    frmUpdateTuner.Show()
+                    objTunerBoard.SetStatusControl(frmUpdateTuner.lvwStatus)
+                    objTunerBoard.SetProgressBar(frmUpdateTuner.progStatus)
                     ' Runs before every SendConfig, so each tuner's send follows its own
                     ' UpdateSysVer call.
                     g_objConfigData.UpdateSysVer()
@@ -138,7 +138,7 @@ Public Class fclsTest
                         MessageBox.Show("Unable to send configruation to Tuner." & vbCrLf & _
                             "Please check power and cable connections.", "Error communicating with Tuner", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     End If
-                    fForm.Close()
+                    frmUpdateTuner.Close()
                 Else
                     MessageBox.Show("Unable to detect Tuner." & vbCrLf & _
                         "Please check power and cable connections.", "Error communicating with Tuner", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -150,7 +150,7 @@ Public Class fclsTest
 
         If strFileName <> "" Then g_objMain.LoadFile(strFileName)
 
-        'Add a handler to the RTB for the log messages.
+        ' Send log messages to rtbLog.
         clsExternalComm.SetLog(rtbLog)
     End Sub
 

@@ -91,7 +91,7 @@ Public Module Globals
 
     Public Const cg_intVersionMajor As Integer = 1
     Public Const cg_intVersionMinor As Integer = 14
-    Public Const cg_intVersionBeta As String = ""
+    Public Const cg_strVersionBeta As String = ""
 
     ' Boards we know about
     Public Enum Boards
@@ -126,7 +126,7 @@ Public Module Globals
     ' Current configuration data
     Public g_objConfigData As clsConfigData
 
-    ' Number of supported pages
+    ' Preset layout: banks and presets per bank
     Public Const cg_intPresetBanks As Integer = 10
     Public Const cg_intPresetsPerBank As Integer = 10
     ''' <summary>
@@ -144,7 +144,7 @@ Public Module Globals
     Public g_boolSlowSend As Boolean = False
 
     ' Various file types
-    Public Enum g_intFileType
+    Public Enum FileTypes
         ''' <summary>
         ''' Selects the subfolder and the extension used by QualifyFileName. Documentation gets a
         ''' folder but no extension.
@@ -230,12 +230,11 @@ Public Module Globals
 
         ' Locate the file
         Dim strFileName As String = cg_strXMChannelList
-        QualifyFileName(strFileName, Globals.g_intFileType.XMChannelList)
+        QualifyFileName(strFileName, Globals.FileTypes.XMChannelList)
         If Not File.Exists(strFileName) Then Exit Sub
 
         ' Open the XM Channel List file
-        Dim fs As New FileStream(strFileName, FileMode.Open, FileAccess.Read)
-        Using sr As New StreamReader(fs, False)
+        Using sr As New StreamReader(New FileStream(strFileName, FileMode.Open, FileAccess.Read), False)
 
         ' Read in each file entry and add to the list
         Dim strLine As String
@@ -244,16 +243,16 @@ Public Module Globals
             strLine = sr.ReadLine()
             If IsNothing(strLine) Then Exit While
 
-            Dim print_sr As New clsXMChannel
+            Dim objChannel As New clsXMChannel
             ' Parse it
-            print_sr.bytChannelNumber = CByte(strLine.Substring(0, 3))
-            print_sr.bytSid = CByte(strLine.Substring(4, 3))
+            objChannel.bytChannelNumber = CByte(strLine.Substring(0, 3))
+            objChannel.bytSid = CByte(strLine.Substring(4, 3))
             ' Lines shorter than 10 characters make Substring throw.
-            print_sr.strName = strLine.Substring(9, strLine.Length - 10)
+            objChannel.strName = strLine.Substring(9, strLine.Length - 10)
 
             ' Add to the list
-            If (print_sr.bytSid = 0) Then Exit While
-            g_listXMChannels.Add(print_sr)
+            If (objChannel.bytSid = 0) Then Exit While
+            g_listXMChannels.Add(objChannel)
         End While
         End Using
     End Sub
@@ -268,12 +267,11 @@ Public Module Globals
 
         ' Locate the file
         Dim strFileName As String = cg_strSiriusChannelList
-        QualifyFileName(strFileName, Globals.g_intFileType.SiriusChannelList)
+        QualifyFileName(strFileName, Globals.FileTypes.SiriusChannelList)
         If Not File.Exists(strFileName) Then Exit Sub
 
         ' Open the siriusl Channel List file
-        Dim fs As New FileStream(strFileName, FileMode.Open, FileAccess.Read)
-        Using sr As New StreamReader(fs, False)
+        Using sr As New StreamReader(New FileStream(strFileName, FileMode.Open, FileAccess.Read), False)
 
         ' Read in each file entry and add to the list
         Dim strLine As String
@@ -284,20 +282,20 @@ Public Module Globals
             strLine = sr.ReadLine()
             If IsNothing(strLine) Then Exit While
 
-            Dim print_sr As New clsSiriusChannel
+            Dim objChannel As New clsSiriusChannel
             ' Parse it
             strTempString = strLine.Substring(0, strLine.IndexOf(","))
-            print_sr.bytChannelNumber = CByte(strTempString)
+            objChannel.bytChannelNumber = CByte(strTempString)
             strLine = strLine.Substring(strLine.IndexOf(",") + 1)
             strTempString = strLine.Substring(0, strLine.IndexOf(","))
-            print_sr.bytSID = CByte(strTempString)
+            objChannel.bytSID = CByte(strTempString)
             ' Only the first two commas split fields, so a name may itself contain commas.
             strTempString = strLine.Substring(strLine.IndexOf(",") + 1)
-            print_sr.strName = strTempString.Substring(1, strTempString.Length - 2)
+            objChannel.strName = strTempString.Substring(1, strTempString.Length - 2)
 
             ' Add to the list
-            If print_sr.bytChannelNumber = 0 And print_sr.bytSID = 0 And print_sr.strName = "" Then Exit While
-            If print_sr.bytChannelNumber <> 0 Then g_listSiriusChannels.Add(print_sr)
+            If objChannel.bytChannelNumber = 0 And objChannel.bytSID = 0 And objChannel.strName = "" Then Exit While
+            If objChannel.bytChannelNumber <> 0 Then g_listSiriusChannels.Add(objChannel)
         End While
         End Using
     End Sub
@@ -312,12 +310,11 @@ Public Module Globals
 
         ' Locate the file
         Dim strFileName As String = cg_strDABChannelList
-        QualifyFileName(strFileName, Globals.g_intFileType.DABChannelList)
+        QualifyFileName(strFileName, Globals.FileTypes.DABChannelList)
         If Not File.Exists(strFileName) Then Exit Sub
 
         ' Open the DAB Channel List file
-        Dim fs As New FileStream(strFileName, FileMode.Open, FileAccess.Read)
-        Using sr As New StreamReader(fs, False)
+        Using sr As New StreamReader(New FileStream(strFileName, FileMode.Open, FileAccess.Read), False)
 
         ' Read in each file entry and add to the list
         Dim strLine As String
@@ -327,25 +324,25 @@ Public Module Globals
             If IsNothing(strLine) Then Exit While
 
             ' Parse it
-            Dim parse_here As Integer
+            Dim intCommaPos As Integer
 
-            Dim print_sr As New clsDABChannel
-            parse_here = strLine.IndexOf(",")
+            Dim objChannel As New clsDABChannel
+            intCommaPos = strLine.IndexOf(",")
             ' Integer.Parse throws on non-numeric text. An ID of 0 ends the list.
-            print_sr.intEnsembleID = Integer.Parse(strLine.Substring(0, parse_here))
-            print_sr.boolIsSecondary = (strLine.Substring(parse_here + 1, 1) = "1")
-            print_sr.strName = strLine.Substring(parse_here + 4, strLine.Length - (parse_here + 5))
+            objChannel.intEnsembleID = Integer.Parse(strLine.Substring(0, intCommaPos))
+            objChannel.boolIsSecondary = (strLine.Substring(intCommaPos + 1, 1) = "1")
+            objChannel.strName = strLine.Substring(intCommaPos + 4, strLine.Length - (intCommaPos + 5))
 
             ' Add to the list
-            If (print_sr.intEnsembleID = 0) Then Exit While
-            g_listDABChannels.Add(print_sr)
+            If (objChannel.intEnsembleID = 0) Then Exit While
+            g_listDABChannels.Add(objChannel)
         End While
         End Using
     End Sub
 
 
     ' Qualify the filename given
-    Public Sub QualifyFileName(ByRef strFileName As String, ByVal intFileType As g_intFileType)
+    Public Sub QualifyFileName(ByRef strFileName As String, ByVal intFileType As FileTypes)
         ' A name that already has a directory part is returned unchanged, and no extension is
         ' added to it.
         Dim strDirName As String = g_strDirectory
@@ -356,17 +353,17 @@ Public Module Globals
 
         ' Otherwise qualify the path
         Select Case intFileType
-            Case g_intFileType.Config
+            Case FileTypes.Config
                 strFileName = strDirName & "\Config\" & strFileName
-            Case g_intFileType.XMChannelList
+            Case FileTypes.XMChannelList
                 strFileName = strDirName & "\Config\" & strFileName
-            Case g_intFileType.SiriusChannelList
+            Case FileTypes.SiriusChannelList
                 strFileName = strDirName & "\Config\" & strFileName
-            Case g_intFileType.DABChannelList
+            Case FileTypes.DABChannelList
                 strFileName = strDirName & "\Config\" & strFileName
-            Case g_intFileType.Firmware
+            Case FileTypes.Firmware
                 strFileName = strDirName & "\Firmware\" & strFileName
-            Case g_intFileType.Documentation
+            Case FileTypes.Documentation
                 strFileName = strDirName & "\Documentation\" & strFileName
         End Select
 
@@ -375,24 +372,24 @@ Public Module Globals
             strFileName = strFileName.Substring(0, strFileName.Length - 1)
         End If
 
-        ' Strip any file type extension
+        ' Append the file type's extension unless it is already there
         Select Case intFileType
-            Case g_intFileType.Config
+            Case FileTypes.Config
                 strTempExt = Path.GetExtension(strFileName)
                 ' A fixed culture keeps the lowercase comparison independent of the user's locale.
                 ' A different extension is appended, not replaced, so "a.txt" becomes
                 ' "a.txt.t2gc".
                 If strTempExt.ToLower(New CultureInfo("en-US", False)) <> ".t2gc" Then strFileName &= ".t2gc"
-            Case g_intFileType.XMChannelList
+            Case FileTypes.XMChannelList
                 strTempExt = Path.GetExtension(strFileName)
                 If strTempExt.ToLower(New CultureInfo("en-US", False)) <> ".xm" Then strFileName &= ".xm"
-            Case g_intFileType.SiriusChannelList
+            Case FileTypes.SiriusChannelList
                 strTempExt = Path.GetExtension(strFileName)
                 If strTempExt.ToLower(New CultureInfo("en-US", False)) <> ".sir" Then strFileName &= ".sir"
-            Case g_intFileType.DABChannelList
+            Case FileTypes.DABChannelList
                 strTempExt = Path.GetExtension(strFileName)
                 If strTempExt.ToLower(New CultureInfo("en-US", False)) <> ".dab" Then strFileName &= ".dab"
-            Case g_intFileType.Firmware
+            Case FileTypes.Firmware
                 strTempExt = Path.GetExtension(strFileName)
                 ' Wildcard specs such as NV-T2SIRv?_?? have no extension, so ".t2gf" is appended
                 ' before the directory search.
@@ -404,7 +401,7 @@ Public Module Globals
     Public Sub Delay(ByVal mSec As Integer)
         ' Busy-waits while pumping messages, so other UI events can run during the delay. A zero
         ' or negative delay still pumps once.
-        Dim QuittingTime As Date = CDate(Now.AddMilliseconds(mSec))
+        Dim QuittingTime As Date = Now.AddMilliseconds(mSec)
 
         Do
             Application.DoEvents()
@@ -432,7 +429,7 @@ Public Module Globals
             strTempFilespec = strBoardFWFilespec(CInt(BoardKind))
 
             ' Locate the file
-            QualifyFileName(strTempFilespec, Globals.g_intFileType.Firmware)
+            QualifyFileName(strTempFilespec, Globals.FileTypes.Firmware)
             ' Throws if the Firmware folder does not exist.
             strFWList = Directory.GetFiles(Path.GetDirectoryName(strTempFilespec), Path.GetFileName(strTempFilespec))
 
@@ -459,7 +456,7 @@ Public Module Globals
                     ' Retro names carry an extra "r", which shifts both by one.
                     MinorRevNumber = FirmwareString.Substring(11, 2)
                 Else
-                    ' FMR, XMR
+                    ' FMG_Retro, XMG_Retro
                     MajorRevNumber = FirmwareString.Substring(10, 1)
                     MinorRevNumber = FirmwareString.Substring(12, 2)
                 End If
