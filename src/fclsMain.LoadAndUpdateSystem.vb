@@ -50,7 +50,7 @@ Partial Public Class fclsMain
 
 #End Region
 
-#Region " File Open/Save Infratstructure Code "
+#Region " File Open/Save Infrastructure Code "
 
     Private Sub btnStartLoad_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStartLoad.Click
         LoadFile()
